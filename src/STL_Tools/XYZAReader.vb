@@ -6,7 +6,7 @@ Imports System.Threading
 
 #End Region ' Imports
 
-Namespace STL_Tools
+Namespace CraftyViewer.STL_Tools
 ''' <summary>
 ''' Reads comma-separated x,y,z,a lines into Vector4 points. It has no closing step and no numeric
 ''' filtering.
@@ -43,8 +43,7 @@ Public Class XYZAReader
     End Function
 
     ''' <summary>
-    ''' Every component gets the lowest value across all three axes. For (1,5,9) and (3,2,7) the
-    ''' result is (1,1,1). An empty array throws.
+    ''' The component-wise minimum over all points. An empty array throws.
     ''' </summary>
     Public Function GetMinMeshPosition(meshArray() As Vector3) As Vector3
         Dim minVertex As New Vector3(0, 0, 0)
@@ -52,25 +51,24 @@ Public Class XYZAReader
         minF(0) = (From mesh In meshArray Select mesh.x).Min
         minF(1) = (From mesh In meshArray Select mesh.y).Min
         minF(2) = (From mesh In meshArray Select mesh.z).Min
-        minVertex.x = minF.Min
-        minVertex.y = minF.Min
-        minVertex.z = minF.Min
+        minVertex.x = minF(0)
+        minVertex.y = minF(1)
+        minVertex.z = minF(2)
         Return minVertex
     End Function
 
     ''' <summary>
-    ''' Each component takes the maximum of the entries filled so far, with the rest at 0. For
-    ''' (-4,-2,-1) the result is (0,0,-1).
+    ''' The component-wise maximum over all points. An empty array throws.
     ''' </summary>
     Public Function GetMaxMeshPosition(meshArray() As Vector3) As Vector3
         Dim maxVertex As New Vector3(0, 0, 0)
         Dim maxF(2) As Single
         maxF(0) = (From mesh In meshArray Select mesh.x).Max
-        maxVertex.x = maxF.Max
+        maxVertex.x = maxF(0)
         maxF(1) = (From mesh In meshArray Select mesh.y).Max
-        maxVertex.y = maxF.Max
+        maxVertex.y = maxF(1)
         maxF(2) = (From mesh In meshArray Select mesh.z).Max
-        maxVertex.z = maxF.Max
+        maxVertex.z = maxF(2)
         Return maxVertex
     End Function
 

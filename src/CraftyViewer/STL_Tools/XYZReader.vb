@@ -48,8 +48,7 @@ Public Class XYZReader
     End Function
 
     ''' <summary>
-    ''' Every component gets the single lowest value across all three axes. For (1,5,9) and (3,2,7),
-    ''' minF is 1,2,7 and the result is (1,1,1). An empty array throws.
+    ''' The component-wise minimum over all points. An empty array throws.
     ''' </summary>
     Public Function GetMinMeshPosition(meshArray() As Vector3) As Vector3
         Dim minVertex As New Vector3(0, 0, 0)
@@ -57,25 +56,24 @@ Public Class XYZReader
         minF(0) = (From mesh In meshArray Select mesh.x).Min
         minF(1) = (From mesh In meshArray Select mesh.y).Min
         minF(2) = (From mesh In meshArray Select mesh.z).Min
-        minVertex.x = minF.Min
-        minVertex.y = minF.Min
-        minVertex.z = minF.Min
+        minVertex.x = minF(0)
+        minVertex.y = minF(1)
+        minVertex.z = minF(2)
         Return minVertex
     End Function
 
     ''' <summary>
-    ''' Each component takes the maximum of the maxF entries filled so far, and unfilled entries are
-    ''' 0. For (1,5,9) and (3,2,7) the result is (3,5,9). For (-4,-2,-1) it is (0,0,-1).
+    ''' The component-wise maximum over all points. An empty array throws.
     ''' </summary>
     Public Function GetMaxMeshPosition(meshArray() As Vector3) As Vector3
         Dim maxVertex As New Vector3(0, 0, 0)
         Dim maxF(2) As Single
         maxF(0) = (From mesh In meshArray Select mesh.x).Max
-        maxVertex.x = maxF.Max
+        maxVertex.x = maxF(0)
         maxF(1) = (From mesh In meshArray Select mesh.y).Max
-        maxVertex.y = maxF.Max
+        maxVertex.y = maxF(1)
         maxF(2) = (From mesh In meshArray Select mesh.z).Max
-        maxVertex.z = maxF.Max
+        maxVertex.z = maxF(2)
         Return maxVertex
     End Function
 
