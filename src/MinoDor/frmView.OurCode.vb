@@ -107,20 +107,7 @@ Partial Public Class frmViewer
 
         'settings..
         Dim settingsItem = New ToolStripMenuItem("Settings...")
-        AddHandler settingsItem.Click, Sub()
-
-                                           ' Settings are saved and reloaded only when the dialog
-                                           ' returns OK; Cancel leaves them untouched. Options is
-                                           ' disposed after every showing.
-                                           Options.ShowDialog()
-
-                                           If Options.DialogResult = Windows.Forms.DialogResult.OK Then
-                                               Options.SaveExitSettings()
-                                               PersistLoadSettings()
-                                           End If
-
-                                           Options.Dispose()
-                                       End Sub
+        AddHandler settingsItem.Click, Sub() ShowViewerSettings()
         menu.Items.Add(settingsItem)
 
         'release selection on closed.
@@ -143,6 +130,43 @@ Partial Public Class frmViewer
 
             e.Handled = True
         End If
+    End Sub
+
+    ' Context-menu items: each runs the toolbar action of the same name.
+    Private Sub DeleteItem_Click(sender As Object, e As EventArgs)
+        mSelection.DeleteSelection()
+    End Sub
+
+    Private Sub MoveSelectionToLayer(layer As netDxf.Tables.Layer)
+        mSelection.MoveSelectionToLayer(layer)
+    End Sub
+
+    Private Sub DrawLineItem_Click(sender As Object, e As EventArgs)
+        mSelection.ToggleTool(SelectionTool.DrawLine)
+    End Sub
+
+    Private Sub NewLayerItem_Click(sender As Object, e As EventArgs)
+        btnAddRow_Click(sender, e)
+    End Sub
+
+    Private Sub UndoItem_Click(sender As Object, e As EventArgs)
+        mSelection.UndoDelete()
+    End Sub
+
+    Private Sub RedoItem_Click(sender As Object, e As EventArgs)
+        mSelection.Redo()
+    End Sub
+
+    Private Sub ClearSelectionItem_Click(sender As Object, e As EventArgs)
+        mSelection.ClearSelection()
+    End Sub
+
+    Private Sub zoomToFitItem_Click(sender As Object, e As EventArgs)
+        FitExtents()
+    End Sub
+
+    Private Sub SaveAsItem_Click(sender As Object, e As EventArgs)
+        If MainForm IsNot Nothing Then MainForm.saveDXFAs()
     End Sub
 
 #End Region

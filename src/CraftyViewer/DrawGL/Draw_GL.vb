@@ -101,6 +101,23 @@ Namespace CraftyViewer.DrawGL
         End Sub
 
         ''' <summary>
+        ''' Applies the orbiter's view after Configure: screen = Pan + Rotation·(scale·(p − (x, y, z))),
+        ''' the mapping Orbiter.SetPivotFromScreen inverts, and marks the pivot while orbiting.
+        ''' Only the mill layout (XY plane facing the viewer) exists, so mode changes nothing.
+        ''' </summary>
+        Sub RotPanScaleWCS(ByVal refGLControl As OpenTK.GLControl, ByVal refOrb As CraftyViewer.Mouse_Orbit.Orbiter, ByVal mode As String, ByVal x As Single, ByVal y As Single, ByVal z As Single)
+            Dim s As Double = CDbl(refOrb.scaleVal)
+            GL.MatrixMode(MatrixMode.Modelview)
+            GL.Translate(CDbl(refOrb.PanX), CDbl(refOrb.PanY), 0.0)
+            ' The identity orientation has angle 0 and a zero axis, which GL.Rotate must not get.
+            If refOrb.orbitStr.angle <> 0 Then GL.Rotate(refOrb.orbitStr.angle, refOrb.orbitStr.ox, refOrb.orbitStr.oy, refOrb.orbitStr.oz)
+            GL.Scale(s, s, s)
+            ' The pivot is in the space SetPivotFromScreen works in, before the offset.
+            DrawOrbitPivotMarker(refOrb)
+            GL.Translate(-x, -y, -z)
+        End Sub
+
+        ''' <summary>
         ''' Draws the orbit pivot as a fixed-size window dot, independent of zoom.
         ''' </summary>
         Private Sub DrawOrbitPivotMarker(ByVal refOrb As CraftyViewer.Mouse_Orbit.Orbiter)

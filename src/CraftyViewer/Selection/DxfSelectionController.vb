@@ -343,6 +343,16 @@ Namespace CraftyViewer.Selection
             mGL.Invalidate()
         End Sub
 
+        ''' <summary>The host's context menu closed: drops the transient hover
+        ''' and right-click state. The selection stays - the menu's Closed
+        ''' comes before the clicked item's Click, which acts on it.</summary>
+        Public Sub ReleaseSelection()
+            mHoverResult = Nothing
+            mHoverInsideControl = False
+            mHasPendingContext = False
+            mGL.Invalidate()
+        End Sub
+
         ''' <summary>Removes the selected entities from the DXF document and
         ''' clears the selection.  The removal is undoable (Ctrl+Z) and shows
         ''' up in the views after the host reloads.</summary>

@@ -1,0 +1,45 @@
+Imports System.Net
+Imports System.Net.NetworkInformation
+
+Namespace MinoDor
+''' <summary>
+''' Compares the running plug-in version with the version text published at a URL.
+''' </summary>
+Public Class MyVersionCheck
+
+    ''' <summary>
+    ''' True when the machine has a network interface that is up (loopback and tunnels do not
+    ''' count). No outside address is contacted.
+    ''' </summary>
+    Public Function IsConnectedToInternet(owner As Form) As Boolean
+        Return NetworkInterface.GetIsNetworkAvailable()
+    End Function
+
+    ''' <summary>
+    ''' Downloads the version text from url and tells the user whether it is newer than
+    ''' currentVersion. With onlyIfNewer set, nothing is shown when no newer version exists.
+    ''' Download errors go to the caller.
+    ''' </summary>
+    Public Sub CheckVerOnline(owner As Form, currentVersion As String, url As String, onlyIfNewer As Boolean)
+        Dim online As String
+        Using client As New WebClient()
+            online = client.DownloadString(url).Trim()
+        End Using
+        Dim cur As String = If(currentVersion, "").Trim()
+        Dim vOnline, vCur As Version
+        Dim newer As Boolean
+        If Version.TryParse(online, vOnline) AndAlso Version.TryParse(cur, vCur) Then
+            newer = vOnline > vCur
+        Else
+            newer = String.Compare(online, cur, StringComparison.OrdinalIgnoreCase) > 0
+        End If
+        If Not newer AndAlso onlyIfNewer Then Return
+        If newer Then
+            RalteNiaMsgBox.Show(owner, "A newer version of MinoDor is available: " & online & vbCrLf & "Installed version: " & cur, "Version check")
+        Else
+            RalteNiaMsgBox.Show(owner, "MinoDor is up to date (version " & cur & ").", "Version check")
+        End If
+    End Sub
+
+End Class
+End Namespace
