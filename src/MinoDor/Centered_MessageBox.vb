@@ -11,7 +11,7 @@ Friend NotInheritable Class Centered_MessageBox
     <ThreadStatic> Private Shared tOwners As List(Of Form)
 
     Private ReadOnly mOwner As Form
-    Private ReadOnly mOpenBefore As New List(Of Form)
+    Private ReadOnly mShownBefore As New List(Of Form)
     Private mTimer As Timer
 
     Public Sub New(ByVal owner As Form)
@@ -19,10 +19,10 @@ Friend NotInheritable Class Centered_MessageBox
         If tOwners Is Nothing Then tOwners = New List(Of Form)
         tOwners.Add(owner)
         For Each f As Form In Application.OpenForms
-            mOpenBefore.Add(f)
+            If f.Visible Then mShownBefore.Add(f)
         Next
-        ' A thread with no message loop (a worker) opens no framework dialog, so it gets no timer.
-        If Not Application.MessageLoop Then Return
+        ' A worker thread (not the owner's) opens no framework dialog, so it gets no timer.
+        If owner IsNot Nothing AndAlso owner.InvokeRequired Then Return
         mTimer = New Timer With {.Interval = 15}
         AddHandler mTimer.Tick, AddressOf CentreNewDialog
         mTimer.Start()
@@ -36,10 +36,11 @@ Friend NotInheritable Class Centered_MessageBox
         End Get
     End Property
 
-    ' The first form opened since the block began is moved onto the owner, then the timer stops.
+    ' The first form shown since the block began is moved onto the owner, then the timer stops.
+    ' (A dialog's form may exist, hidden, before the block.)
     Private Sub CentreNewDialog(ByVal sender As Object, ByVal e As EventArgs)
         For Each f As Form In Application.OpenForms
-            If f.Visible AndAlso f IsNot mOwner AndAlso Not mOpenBefore.Contains(f) Then
+            If f.Visible AndAlso f IsNot mOwner AndAlso Not mShownBefore.Contains(f) Then
                 mTimer.Stop()
                 CentreOn(f, mOwner)
                 Return
