@@ -85,7 +85,7 @@ Friend NotInheritable Class CollapsibleSection
     ''' <summary>
     '''Matches the width of the given collapsible sections.
     '''</summary>
-    Public Shared Sub MatchWidths(sections As CollapsibleSection())
+    Public Shared Sub MatchWidths(ParamArray sections As CollapsibleSection())
         ' Takes the widest body control plus its margins across all sections. A 180 px control
         ' with 3 px margins each side and the 10 px left padding gives 196. With no controls, each
         ' section gets just its body padding.

@@ -4,7 +4,6 @@ Module InvokeModule
     ''' <summary>
     ''' Waits until the action has run on the UI thread.
     ''' </summary>
-    <Extension()>
     Public Sub myInvoke(ByVal control As Control, ByVal action As Action)
         If control.InvokeRequired Then
             control.Invoke(New MethodInvoker(Sub() action.Invoke()))
@@ -16,7 +15,6 @@ Module InvokeModule
     ''' <summary>
     ''' Returns at once when off the UI thread, but runs the action inline when already on it.
     ''' </summary>
-    <Extension()>
     Public Sub myBeginInvoke(ByVal control As Control, ByVal action As Action)
         If control.InvokeRequired Then
             control.BeginInvoke(New MethodInvoker(Sub() action.Invoke()))

@@ -192,6 +192,227 @@ Partial Public Class RalteNia_Form
     End Sub
 #End Region
 
+#Region "Frame Processing"
+    Dim outputstring1, outputstring2, outputstring3, outputstring4, outputstring5 As String
+
+    ''' <summary>
+    ''' The camera's ImageGrabbed handler, run on the capture thread for every frame: retrieve,
+    ''' count, threshold and edge the frame as Auto Tune does, mask it, run the chosen detector,
+    ''' draw the overlays and show the chosen view stage.
+    ''' </summary>
+    Private Sub ProcessFrame(sender As Object, e As EventArgs)
+        Try
+            Dim cam As VideoCapture = TryCast(sender, VideoCapture)
+            If cam Is Nothing OrElse Not cam.Retrieve(_frame) OrElse _frame.Width = 0 Then
+                mRetrieveFailures += 1
+                ' Failures are reported only once no frame has come for the grace time, counted
+                ' from Start until the first frame and from the last good frame after that.
+                If mLastFrameSW.Elapsed.TotalSeconds > If(mFramesOK = 0, FirstFrameGraceSeconds, FrameGapGraceSeconds) Then
+                    ReportFrameError(New Exception("No frame could be retrieved from the camera"))
+                End If
+                Return
+            End If
+            mFramesOK += 1
+            mLastFrameSW.Restart()
+            fpsCount += 1
+            If fpsSW.ElapsedMilliseconds >= 1000 Then
+                camFPS = fpsCount * 1000.0 / fpsSW.ElapsedMilliseconds
+                fpsCount = 0
+                fpsSW.Restart()
+            End If
+            CaptureAutoTuneFrame()
+
+            Dim s As FrameSettings = CType(Me.Invoke(New Func(Of Integer, FrameSettings)(AddressOf GetFrameSettings),
+                                                     Math.Min(_frame.Width, _frame.Height)), FrameSettings)
+            colorLines = New Bgr(s.LineColor).MCvScalar
+            colorTargetPoint = New Bgr(s.TargetColor).MCvScalar
+            colorVector = New Bgr(s.MoveVectorColor).MCvScalar
+            pointCenterFrame = New Drawing.Point(CInt(_frame.Width / 2), CInt(_frame.Height / 2))
+
+            ' The same binary, smoothing and edge steps as Auto Tune, so tuned values act the same.
+            Dim binary As Mat = If(s.HsvModeOn, _HSVthresholdFrame, _threshgrayFrame)
+            BuildBinary(_frame, s.HsvModeOn, s.BlurVal, CInt(s.HLow), CInt(s.HHigh), CInt(s.SLow), CInt(s.SHigh),
+                        CInt(s.VLow), CInt(s.VHigh), binary)
+            SmoothBinary(binary, _smoothedGrayFrame)
+            CannyEdges(_smoothedGrayFrame, CInt(s.CannyLowVal), CInt(s.CannyHighVal), s.CannyThicknessVal, _cannyFrame)
+            ' Stages made only to be shown.
+            If s.ViewHSVOrigOn Then CvInvoke.CvtColor(_frame, _HSVFrame, ColorConversion.Bgr2Hsv)
+            If s.ViewGrayBlurOn OrElse (s.MultiViewOn AndAlso Not s.HsvModeOn) Then
+                CvInvoke.CvtColor(_frame, _blurry, ColorConversion.Bgr2Gray)
+                If s.BlurVal > 0 Then CvInvoke.GaussianBlur(_blurry, _blurry, New Drawing.Size(s.BlurVal Or 1, s.BlurVal Or 1), 0, 0, BorderType.Reflect101)
+            End If
+
+            Dim edges As Mat = _cannyFrame
+            Dim masked As Mat = _frame
+            _frame.CopyTo(_outputFrame)
+            If s.MaskedOn Then
+                Using mask As Mat = Mat.Zeros(_frame.Rows, _frame.Cols, DepthType.Cv8U, 1)
+                    If s.RectMaskOn Then
+                        ' Centred on the frame, its height along the mask direction angClick (0 is
+                        ' up, -90 is right) and its width across it.
+                        Dim a As Double = (angClick + 90) * Math.PI / 180
+                        Dim hx As Double = Math.Cos(a) * s.MaskHeightRadVal / 2, hy As Double = -Math.Sin(a) * s.MaskHeightRadVal / 2
+                        Dim wx As Double = Math.Sin(a) * s.RecMaskWidthVal / 2, wy As Double = Math.Cos(a) * s.RecMaskWidthVal / 2
+                        Dim c As Drawing.Point = pointCenterFrame
+                        Using corners As New VectorOfPoint({New Drawing.Point(CInt(c.X + hx + wx), CInt(c.Y + hy + wy)),
+                                                            New Drawing.Point(CInt(c.X + hx - wx), CInt(c.Y + hy - wy)),
+                                                            New Drawing.Point(CInt(c.X - hx - wx), CInt(c.Y - hy - wy)),
+                                                            New Drawing.Point(CInt(c.X - hx + wx), CInt(c.Y - hy + wy))})
+                            CvInvoke.FillConvexPoly(mask, corners, New MCvScalar(255))
+                        End Using
+                    Else
+                        CvInvoke.Circle(mask, pointCenterFrame, CInt(s.MaskHeightRadVal), New MCvScalar(255), -1)
+                    End If
+                    _maskedFrame.Dispose()
+                    _maskedFrame = Mat.Zeros(_frame.Rows, _frame.Cols, DepthType.Cv8U, 3)
+                    _frame.CopyTo(_maskedFrame, mask)
+                    _maskedcannyFrame.Dispose()
+                    _maskedcannyFrame = Mat.Zeros(_frame.Rows, _frame.Cols, DepthType.Cv8U, 1)
+                    _cannyFrame.CopyTo(_maskedcannyFrame, mask)
+                    MaskOutline(mask, _outputFrame)
+                End Using
+                edges = _maskedcannyFrame
+                masked = _maskedFrame
+            End If
+
+            If s.LineDetectOn Then
+                LineDetect(edges, s)
+            ElseIf s.ContourDetectOn Then
+                ContourCntr(edges, _outputFrame, pointCenterFrame, s).Dispose()
+            End If
+            If s.CrosshairsOn Then drawreticle(_outputFrame, s)
+            If s.OverlayDROOn Then DROonDisplay(_outputFrame, UC.GetXpos, UC.GetYpos, UC.GetZpos, s)
+
+            ' lockVid is held while setScreens swaps the image boxes.
+            If lockVid Then Return
+            If s.MultiViewOn Then
+                CaptureBoxTL.Image = _frame
+                CaptureBoxTR.Image = If(s.HsvModeOn, binary, _blurry)
+                CaptureBoxLL.Image = edges
+                CaptureBoxLR.Image = _outputFrame
+            Else
+                Dim view As Mat = _outputFrame
+                If s.ViewCaptureOn Then view = _frame
+                If s.ViewMaskedOn Then view = masked
+                If s.ViewGrayBlurOn Then view = _blurry
+                If s.ViewHSVOrigOn Then view = _HSVFrame
+                If s.ViewHSVThreshOn Then view = binary
+                If s.ViewCannyOn Then view = edges
+                captureboxMain.Image = view
+            End If
+        Catch ex As Exception
+            ReportFrameError(ex)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Snapshot of the detection and overlay controls, taken on the UI thread for one frame.
+    ''' Without "Use custom line detection settings" the line values are the built-in defaults:
+    ''' rho 1 and 180 angles as the tooltips suggest, and lengths scaled to the frame's smaller
+    ''' side <paramref name="m"/> as Auto Tune sets them.
+    ''' </summary>
+    Private Function GetFrameSettings(m As Integer) As FrameSettings
+        Dim adv As Boolean = cbAdvancedAdjust.Checked
+        Return New FrameSettings With {
+            .LineColor = btnLineColor.BackColor, .TargetColor = btnTargetColor.BackColor,
+            .MoveVectorColor = btnMoveVectorColor.BackColor, .CrosshairColor = btnCrosshairColor.BackColor,
+            .DROOverlayColor = btnDROOverlayColor.BackColor, .PidTimerEnabled = timerPIDUpdate.Enabled,
+            .HsvModeOn = cbHsvCheckBox.Checked, .RoundMaskOn = rbRoundMask.Checked, .RectMaskOn = rbRectMask.Checked,
+            .LineDetectOn = cbLineDetect.Checked, .AdvancedAdjustOn = adv, .MaskedOn = CheckBoxMasked.Checked,
+            .IntersectionsOn = cbIntersections.Checked, .PidModeOn = rbPID.Checked, .PidCenterModeOn = rbPIDcenter.Checked,
+            .AngVelModeOn = rbAngVel.Checked, .ContourDetectOn = cbContourDetect.Checked, .CircleDetectOn = cbCircleDetect.Checked,
+            .CrosshairsOn = cbCrosshairs.Checked, .OverlayDROOn = cbOverlayDRO.Checked, .MultiViewOn = rbMulti.Checked,
+            .ViewCaptureOn = rb_Capture.Checked, .ViewMaskedOn = rb_masked.Checked, .ViewGrayBlurOn = rbGrayBlur.Checked,
+            .ViewHSVOrigOn = rbHSVorig.Checked, .ViewHSVThreshOn = rbHSVthresh.Checked, .ViewCannyOn = rb_Canny.Checked,
+            .ViewCompOutputOn = rb_CompOutput.Checked, .AutoStopTargetOn = cbAutoStopTarget.Checked,
+            .BlurVal = CInt(nudBlur.Value), .MaskHeightRadVal = nudMaskHeightRad.Value, .RecMaskWidthVal = nudRecMaskWidth.Value,
+            .DeltaMaskAngleVal = nudDeltaMaskAngle.Value, .CannyLowVal = nudCannyLow.Value, .CannyHighVal = nudCannyHigh.Value,
+            .CannyThicknessVal = CInt(nudCannyThickness.Value),
+            .RhoVal = If(adv, CDbl(nudRho.Value), 1), .ThetaVal = If(adv, CDbl(nudTheta.Value), 180),
+            .LineThresholdVal = If(adv, CInt(nudLineThreshold.Value), 40),
+            .LineMinVal = If(adv, CDbl(nudLineMin.Value), 0.08 * m), .LineGapVal = If(adv, CDbl(nudLineGap.Value), 0.02 * m),
+            .LineDistThresVal = If(adv, CDbl(nudLineDistThres.Value), 0.1 * m), .AngleThresVal = If(adv, CDbl(nudAngleThres.Value), 10),
+            .ColinearityVal = If(adv, CDbl(nudColinearity.Value), 0.1 * m), .CircleThreshVal = nudCircleThresh.Value,
+            .LineWidthVal = CInt(nudLineWidth.Value), .CircleRadiusVal = CInt(nudCircleRadius.Value),
+            .CrosshairCirclesVal = CInt(nudCrosshairCircles.Value),
+            .HLow = trackbar_H.ValueLeft, .HHigh = trackbar_H.ValueRight, .SLow = trackbar_S.ValueLeft,
+            .SHigh = trackbar_S.ValueRight, .VLow = trackbar_V.ValueLeft, .VHigh = trackbar_V.ValueRight}
+    End Function
+
+    ''' <summary>
+    ''' Line detector: Hough segments on the edges, merged and drawn. With Intersections on, the
+    ''' crossing of the two longest lines is the target. Otherwise the longest line is traced: its
+    ''' point nearest the frame centre is the centre target, its end ahead in the mask direction
+    ''' the far target, and the mask direction turns toward the line by at most the Mask Max Angle
+    ''' Delta per frame (any amount on the first frame after a double-click). No line targets the
+    ''' frame centre, as in ContourCntr.
+    ''' </summary>
+    Private Sub LineDetect(edges As Mat, settings As FrameSettings)
+        Dim found As New List(Of LineSegment2D)(CvInvoke.HoughLinesP(edges, settings.RhoVal, Math.PI / Math.Max(1.0, settings.ThetaVal),
+                                                                      settings.LineThresholdVal, settings.LineMinVal, settings.LineGapVal))
+        found = MergeColinearLineSegments(found, settings.LineDistThresVal, settings.AngleThresVal, settings.ColinearityVal)
+        For Each ln As LineSegment2D In found
+            CvInvoke.Line(_outputFrame, ln.P1, ln.P2, colorLines, 2)
+        Next
+        Dim best As List(Of LineSegment2D) = GetTwoLongestLines(found)
+        Dim c As Drawing.Point = pointCenterFrame
+        Dim nearPt As New Drawing.PointF(c.X, c.Y)
+        Dim farPt As Drawing.PointF = nearPt
+        If settings.IntersectionsOn AndAlso best.Count = 2 Then
+            Dim a As LineSegment2D = best(0), b As LineSegment2D = best(1)
+            Dim ux As Double = a.P2.X - a.P1.X, uy As Double = a.P2.Y - a.P1.Y
+            Dim vx As Double = b.P2.X - b.P1.X, vy As Double = b.P2.Y - b.P1.Y
+            ' The two lines are more than 45 degrees apart, so the denominator is never zero.
+            Dim t As Double = ((b.P1.X - a.P1.X) * vy - (b.P1.Y - a.P1.Y) * vx) / (ux * vy - uy * vx)
+            nearPt = New Drawing.PointF(CSng(a.P1.X + t * ux), CSng(a.P1.Y + t * uy))
+            farPt = nearPt
+        ElseIf best.Count > 0 Then
+            Dim p1 As Drawing.Point = best(0).P1, p2 As Drawing.Point = best(0).P2
+            Dim dir As Double = (angClick + 90) * Math.PI / 180
+            If (p2.X - p1.X) * Math.Cos(dir) - (p2.Y - p1.Y) * Math.Sin(dir) < 0 Then
+                p1 = best(0).P2
+                p2 = best(0).P1
+            End If
+            Dim dx As Double = p2.X - p1.X, dy As Double = p2.Y - p1.Y
+            Dim t As Double = ((c.X - p1.X) * dx + (c.Y - p1.Y) * dy) / (dx * dx + dy * dy)
+            nearPt = New Drawing.PointF(CSng(p1.X + t * dx), CSng(p1.Y + t * dy))
+            farPt = New Drawing.PointF(p2.X, p2.Y)
+            errorangle = Math.IEEERemainder(Math.Atan2(-dy, dx) * 180 / Math.PI - 90 - angClick, 360)
+            Dim turn As Double = errorangle
+            If limitAngle Then turn = Math.Max(-settings.DeltaMaskAngleVal, Math.Min(settings.DeltaMaskAngleVal, turn))
+            System.Threading.Interlocked.Exchange(angClick, angClick + turn)
+            limitAngle = True
+        End If
+
+        Dim tg As New Drawing.Point(CInt(farPt.X), CInt(farPt.Y))
+        CvInvoke.Circle(_outputFrame, tg, 7, colorTargetPoint, -1)
+        Me.DrawMoveVector(_outputFrame, tg, c, colorVector)
+        Me.autostopTarget(tg, c, settings)
+        Me.setPIDTarget(nearPt, farPt, settings)
+
+        ' Same readouts as ContourCntr; the modes are exclusive radio buttons.
+        errorX = If(settings.AngVelModeOn, TargetXAngVel, TargetXPos) - CurrentXPos
+        errorY = If(settings.AngVelModeOn, TargetYAngVel, TargetYPos) - CurrentYPos
+        errorXcenter = If(settings.PidCenterModeOn, TargetXCenter - CurrentXPos, 0)
+        errorYcenter = If(settings.PidCenterModeOn, TargetYCenter - CurrentYPos, 0)
+        Me.outputstring1 = "Cur X Error= " + fn(errorX, 4) + " + " + fn(errorXcenter, 4)
+        Me.outputstring2 = "Cur Y Error= " + fn(errorY, 4) + " + " + fn(errorYcenter, 4)
+        Me.outputstring3 = "Angle = " + fn(errorangle, 4)
+        Me.outputstring4 = "VelAng= " + fn(speedalpha, 4)
+        Me.outputstring5 = "VelMag = " + fn(speedmagnitude, 4)
+        Me.BeginInvoke(New Action(AddressOf PrintErrorString))
+    End Sub
+
+    ''' <summary>Shows the readout texts of the last frame in the five readout labels.</summary>
+    Private Sub PrintErrorString()
+        errorXLabel.Text = outputstring1
+        errorYLabel.Text = outputstring2
+        ErrAngleLabel.Text = outputstring3
+        Label_velAngle.Text = outputstring4
+        Label_velMag.Text = outputstring5
+    End Sub
+#End Region
+
 
 #Region "Masking"
 

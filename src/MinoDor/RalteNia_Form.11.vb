@@ -426,8 +426,8 @@ Partial Public Class RalteNia_Form
 #Region "Main Window Control"
 
 #Region "Slide panels code"
-    Private WithEvents tmrLeftPanelSlide As System.Windows.Forms.Timer
-    Private WithEvents tmrRightPanelSlide As System.Windows.Forms.Timer
+    Private WithEvents tmrLeftPanelSlide As New System.Windows.Forms.Timer With {.Interval = 10}
+    Private WithEvents tmrRightPanelSlide As New System.Windows.Forms.Timer With {.Interval = 10}
 
     Private Sub btnLeftPanelHide_Click(sender As System.Object, e As System.EventArgs) Handles btnLeftPanelHide.Click
         ' StartLeftPanelSlide flips mLeftPanelExpanded before this line, so the value saved is the

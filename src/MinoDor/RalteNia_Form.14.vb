@@ -108,7 +108,7 @@ Partial Public Class RalteNia_Form
         MPGMulti
     End Enum
 
-    Friend Enum Offset As Integer
+    Public Enum Offset As Integer
         None
         Camera
         Spindle

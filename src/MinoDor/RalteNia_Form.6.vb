@@ -32,7 +32,7 @@ Partial Public Class RalteNia_Form
 
 
 #Region "Global Declarations"
-    Private PluginMain As UCCNCplugin
+    Public PluginMain As UCCNCplugin
     Public MustClose As Boolean = False
     Public lastWorkCoord As Integer = 0
     Public lastG68 As Integer = 0
@@ -43,24 +43,11 @@ Partial Public Class RalteNia_Form
     Public IsMovingFlag As Boolean = False
     Public abortflag As Boolean = False
 
-    Enum Offset
-        None
-        Xplus
-        Yplus
-        Zplus
-        Xminus
-        Yminus
-        Zminus
-        XminusYminus
-        XplusYminus
-        XplusYplus
-        XminusYplus
-    End Enum
     Public CurOffset As Offset = Offset.None
 
 #Region "camera declarations"
     Private Shared _frame As Mat
-    Private _capture As VideoCapture = Nothing
+    Public _capture As VideoCapture = Nothing
     Dim lockVid As Boolean = False
     Dim colorLine2 As MCvScalar = New MCvScalar(0, 255, 0)
     Dim colorLine1 As MCvScalar = New MCvScalar(255, 0, 0)
@@ -250,14 +237,6 @@ Partial Public Class RalteNia_Form
     End Sub
 
 #End Region
-
-    Enum JogMode
-        JogCont
-        JogStep
-        MPGCont
-        MPGSingle
-        MPGMulti
-    End Enum
 
 
     Private Function getLastJogMode() As JogMode

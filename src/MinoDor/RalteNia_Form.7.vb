@@ -521,7 +521,7 @@ Partial Public Class RalteNia_Form
 
         Try
             ' BeginInvoke throws InvalidOperationException once the form's handle is gone.
-            BeginInvoke(New System.Action(Sub() ApplyAutoTuneResult(result)))
+            BeginInvoke(New System.Action(Sub() ApplyAutoTune(result)))
         Catch ex As System.InvalidOperationException
             'Form is gone / handle destroyed.  Nothing to report.
         End Try

@@ -146,10 +146,6 @@ Partial Public Class RalteNia_Form
     Dim colorLines As Emgu.CV.Structure.MCvScalar
     Dim colorTargetPoint As Emgu.CV.Structure.MCvScalar
     Dim colorVector As Emgu.CV.Structure.MCvScalar
-    Dim colorLine2 As Emgu.CV.Structure.MCvScalar
-    Dim colorLine1 As Emgu.CV.Structure.MCvScalar
-    Dim colorMin As Emgu.CV.Structure.MCvScalar
-    Dim colorMax As Emgu.CV.Structure.MCvScalar
     Dim TargetXAngVel As Double
     Dim TargetYAngVel As Double
     Dim CurrentXPos As Double
@@ -275,15 +271,15 @@ Partial Public Class RalteNia_Form
 #End Region
 
     Private lblLineMode As Label
-    Private ReadOnly _sideButtonText As Dictionary(Of Button, String)
-    Private ReadOnly _sideButtonReadsUp As Dictionary(Of Button, Boolean)
+    Private ReadOnly _sideButtonText As New Dictionary(Of Button, String)
+    Private ReadOnly _sideButtonReadsUp As New Dictionary(Of Button, Boolean)
 
 #Region "Startup Timeouts and Single-Thread Guards"
     Private mFillingCameraList As Boolean
     Private mCameraStarting As Boolean
     Private mStartToken As Object   ' Invalidated on every stop / new start
     Private Const CameraStartTimeoutSeconds As Integer = 15
-    Private ReadOnly mLastFrameSW As Stopwatch
+    Private ReadOnly mLastFrameSW As New Stopwatch()
     Private mFramesOK As Long
     Private mRetrieveFailures As Long
 #End Region

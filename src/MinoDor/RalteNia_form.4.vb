@@ -40,7 +40,7 @@ Partial Public Class RalteNia_Form
 
         ' When the current side is unknown the user picks it. Cancel aborts without changing
         ' anything.
-        If CurOffset = Offset.Unknown Then
+        If CurOffset = Offset.None Then
             Dim rs As Windows.Forms.DialogResult
             Using New Centered_MessageBox(Me)
                 rs = RalteNiaMsgBox.Show(Me, "Is current DRO position set relative to Camera or Spindle?  Click Yes for at camera, No for at spindle, Cancel to abort", "Are DROs set relative to the camera position, or the spindle possition?", MessageBoxButtons.YesNoCancel)
@@ -95,7 +95,7 @@ Partial Public Class RalteNia_Form
         End If
 
 
-        If CurOffset = Offset.Unknown Then
+        If CurOffset = Offset.None Then
 
             Dim rs = RalteNiaMsgBox.Show(Me, "Is current DRO position set relative to Camera or Spindle?  Click Yes for at camera, No for at spindle, Cancel to abort", "Are DROs set relative to the camera position, or the spindle possition?", MessageBoxButtons.YesNoCancel)
 

@@ -38,7 +38,7 @@ Partial Public Class frmViewer
     Private colorGrid As Color = Color.Blue
     Private colorPerim As Color = Color.Red
 
-    Private LockCombo As Boolean = False
+    Public LockCombo As Boolean = False
     Private LockDGV As Boolean = False
     Private lastG68 As Integer = 0
     Private lastThrProc As Boolean = False

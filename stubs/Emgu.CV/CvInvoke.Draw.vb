@@ -174,5 +174,13 @@ Namespace Emgu.CV
                       End Using
                   End Sub)
         End Sub
+        Public Shared Sub FillConvexPoly(img As IInputOutputArray, points As IInputArray, color As MCvScalar,
+                                         Optional lineType As LineType = LineType.EightConnected, Optional shift As Integer = 0)
+            Dim pts = DirectCast(points, VectorOfPoint).ToArray()
+            Paint(img, color, 1, lineType, Sub(g, pen, br)
+                                               g.FillPolygon(br, pts)
+                                               g.DrawPolygon(pen, pts)
+                                           End Sub)
+        End Sub
     End Class
 End Namespace

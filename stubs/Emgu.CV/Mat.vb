@@ -261,5 +261,23 @@ Namespace Emgu.CV
             If v >= 255 Then Return 255
             Return CByte(Math.Round(v))
         End Function
+        Public Shared Function Zeros(rows As Integer, cols As Integer, type As DepthType, channels As Integer) As Mat
+            Dim z As New Mat(rows, cols, type, channels)
+            z.PutRaw(New Byte(rows * cols * channels * ElemSize(type) - 1) {})
+            Return z
+        End Function
+        Public Sub CopyTo(m As IOutputArray, Optional mask As IInputArray = Nothing)
+            Dim d = CvInvoke.M(m), src = GetRaw(), es = NumberOfChannels * ElemSize(Depth)
+            If mask Is Nothing Then d.Create(Rows, Cols, Depth, NumberOfChannels) : d.PutRaw(src) : Return
+            Dim mk = CvInvoke.M(mask).GetBytes()
+            If d.Rows <> Rows OrElse d.Cols <> Cols OrElse d.Depth <> Depth OrElse d.NumberOfChannels <> NumberOfChannels Then
+                d.Create(Rows, Cols, Depth, NumberOfChannels) : d.PutRaw(New Byte(src.Length - 1) {})
+            End If
+            Dim o = d.GetRaw()
+            For i = 0 To mk.Length - 1
+                If mk(i) <> 0 Then Array.Copy(src, i * es, o, i * es, es)
+            Next
+            d.PutRaw(o)
+        End Sub
     End Class
 End Namespace
