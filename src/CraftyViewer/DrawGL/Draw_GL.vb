@@ -629,8 +629,6 @@ Namespace CraftyViewer.DrawGL
             Next
 
             GL.End()
-
-            GL.End()
         End Sub
 
         ''' <summary>
@@ -677,7 +675,6 @@ Namespace CraftyViewer.DrawGL
             End Try
             GL.End()
             eror = GL.GetError()
-            GL.End()
 
         End Sub
 
