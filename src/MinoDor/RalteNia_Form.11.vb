@@ -937,7 +937,7 @@ Partial Public Class RalteNia_Form
 
             Dim kpvelrate As Double = CDbl(nudKPangvel.Value)
             Dim kivelrate As Double = CDbl(nudKIangvel.Value)
-            Dim kdvelrate As Double = CDbl(nudKPangvel.Value)
+            Dim kdvelrate As Double = CDbl(nudKDangvel.Value)
 
             xPIDAngVel = New PID(kpvelrate, kivelrate, kdvelrate, 0, 1000, -1000)
             yPIDAngVel = New PID(kpvelrate, kivelrate, kdvelrate, 0, 1000, -1000)
