@@ -46,7 +46,7 @@ Public Class CircleForm
         Dim newpoint As PointF = New PointF(CSng(UC.GetXpos), CSng(UC.GetYpos))
         ' Only a repeat of the previous sample is dropped, compared exactly, so the machine must
         ' move before another point is added.
-        If newpoint <> lastpoint Then
+        If pointlist.Count = 0 OrElse newpoint <> lastpoint Then
             pointlist.Add(newpoint)
             lblPointCount.Text = pointlist.Count.ToString
             lastpoint = newpoint

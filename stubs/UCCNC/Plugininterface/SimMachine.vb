@@ -26,6 +26,10 @@ Friend NotInheritable Class SimMachine
     Private ReadOnly gate As New Object()
     Private ReadOnly clock As Stopwatch = Stopwatch.StartNew()
     Private lastT As Double
+    ' Motion queued on an idle machine starts this late (s), as the controller takes it up on a
+    ' later cycle: a caller reading the position right after Code still sees the start point.
+    Private Const StartDelay As Double = 0.05
+    Private holdUntil As Double
     Private ReadOnly pos(2) As Double          ' machine coordinates
     Private ReadOnly jogVel(2) As Double       ' units/min, signed
     Private ReadOnly offsets(5, 2) As Double   ' G54..G59
@@ -46,11 +50,12 @@ Friend NotInheritable Class SimMachine
     Private Sub Advance()
         Dim now As Double = clock.Elapsed.TotalSeconds
         Dim dt As Double = now - lastT
-        lastT = now
         If dt <= 0 Then Return
         For a As Integer = 0 To 2
             pos(a) += jogVel(a) / 60.0 * dt
         Next
+        dt = now - Math.Max(lastT, holdUntil)
+        lastT = now
         Do While dt > 0 AndAlso moves.Count > 0
             Dim m As Move = moves.Peek()
             Dim d As Double = Dist(pos, m.Target)
@@ -89,6 +94,7 @@ Friend NotInheritable Class SimMachine
 
     Private Sub Enqueue(target() As Double, speed As Double)
         If speed <= 0 OrElse Dist(Tail(), target) < 0.0000001 Then Return
+        If moves.Count = 0 Then holdUntil = lastT + StartDelay
         moves.Enqueue(New Move With {.Target = target, .Speed = speed})
     End Sub
 
