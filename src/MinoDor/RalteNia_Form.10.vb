@@ -238,8 +238,8 @@ Partial Public Class RalteNia_Form
             ' Stages made only to be shown.
             If s.ViewHSVOrigOn Then CvInvoke.CvtColor(_frame, _HSVFrame, ColorConversion.Bgr2Hsv)
             If s.ViewGrayBlurOn OrElse (s.MultiViewOn AndAlso Not s.HsvModeOn) Then
-                CvInvoke.CvtColor(_frame, _blurry, ColorConversion.Bgr2Gray)
-                If s.BlurVal > 0 Then CvInvoke.GaussianBlur(_blurry, _blurry, New Drawing.Size(s.BlurVal Or 1, s.BlurVal Or 1), 0, 0, BorderType.Reflect101)
+                CvInvoke.CvtColor(_frame, _grayFrame, ColorConversion.Bgr2Gray)
+                If s.BlurVal > 0 Then CvInvoke.GaussianBlur(_grayFrame, _grayFrame, New Drawing.Size(s.BlurVal Or 1, s.BlurVal Or 1), 0, 0, BorderType.Reflect101)
             End If
 
             Dim edges As Mat = _cannyFrame
@@ -287,14 +287,14 @@ Partial Public Class RalteNia_Form
             If lockVid Then Return
             If s.MultiViewOn Then
                 CaptureBoxTL.Image = _frame
-                CaptureBoxTR.Image = If(s.HsvModeOn, binary, _blurry)
+                CaptureBoxTR.Image = If(s.HsvModeOn, binary, _grayFrame)
                 CaptureBoxLL.Image = edges
                 CaptureBoxLR.Image = _outputFrame
             Else
                 Dim view As Mat = _outputFrame
                 If s.ViewCaptureOn Then view = _frame
                 If s.ViewMaskedOn Then view = masked
-                If s.ViewGrayBlurOn Then view = _blurry
+                If s.ViewGrayBlurOn Then view = _grayFrame
                 If s.ViewHSVOrigOn Then view = _HSVFrame
                 If s.ViewHSVThreshOn Then view = binary
                 If s.ViewCannyOn Then view = edges

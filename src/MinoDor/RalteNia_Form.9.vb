@@ -143,8 +143,8 @@ Partial Public Class RalteNia_Form
         AddHandler startTimer.Tick,
             Sub()
                 ' Polled every 100 ms on the UI thread. Start completes once capture is running or
-                ' the connect thread is reported Running.
-                If _captureInProgress OrElse (t IsNot Nothing AndAlso t.ThreadState = System.Threading.ThreadState.Running) Then
+                ' the connect thread has finished.
+                If _captureInProgress OrElse (t IsNot Nothing AndAlso Not t.IsAlive) Then
                     startTimer.Stop()
                     startTimer.Dispose()
                     FinishCameraStart()
