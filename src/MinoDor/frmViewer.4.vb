@@ -281,7 +281,7 @@ Partial Public Class frmViewer
             Dim fileName As String = IO.Path.GetExtension(FULLfileName(0))
             If fileName = ".stl" Or fileName = ".STL" Or fileName = ".txt" Or fileName = ".TXT" Then
                 e.Effect = DragDropEffects.Copy
-            ElseIf fileName = ".per" Or fileName = ".grid" Or fileName = ".perim" Or fileName = ".grid" Or fileName = ".pcloud" Then
+            ElseIf fileName = ".per" Or fileName = ".grid" Or fileName = ".perim" Or fileName = ".GRID" Or fileName = ".pcloud" Or fileName = ".PERIM" Or fileName = ".PCLOUD" Then
                 e.Effect = DragDropEffects.Copy
             Else
                 e.Effect = DragDropEffects.None
@@ -540,11 +540,11 @@ Partial Public Class frmViewer
                 GlobalmaxPos.y = objectMaxPosY
             End If
 
-            If objectMinPosY < GlobalminPos.z Then
+            If objectMinPosZ < GlobalminPos.z Then
                 GlobalminPos.z = objectMinPosZ
             End If
 
-            If objectMaxPosY > GlobalmaxPos.z Then
+            If objectMaxPosZ > GlobalmaxPos.z Then
                 GlobalmaxPos.z = objectMaxPosZ
             End If
         Catch ex As Exception

@@ -476,7 +476,7 @@ Partial Public Class frmViewer
         End Try
     End Sub
 
-    Private Sub dgvLayers_CurrentCellDirtyStateChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub dgvLayers_CurrentCellDirtyStateChanged(ByVal sender As Object, ByVal e As EventArgs) Handles dgvLayers.CurrentCellDirtyStateChanged
         Try
             ' The edit is committed as soon as the cell becomes dirty. Without this,
             ' CellValueChanged would only be raised when the cell loses focus.
@@ -630,7 +630,7 @@ Partial Public Class frmViewer
 
                         If (result = DialogResult.OK) Then
                             Dim li As Integer
-                            Dim laycnt As ReadOnlyCollection(Of netDxf.Tables.Layer) = dxfdoc.Layers
+                            Dim laycnt As ReadOnlyCollection(Of netDxf.Tables.Layer) = MainForm.dxfdoc.Layers
                             ' The outer loop runs its body once, for the clicked row. It relies on
                             ' grid row N being the Nth layer in Layers order.
                             If laycnt.Count <> 0 Then
@@ -649,7 +649,7 @@ Partial Public Class frmViewer
                                             i = pt3_row.Count - 1
                                             Do While i >= 0
                                                 If pt3_row(i).Layer.Name = LayerDeleted Then 'verify only on the layer selected on the cmbLayerEntity
-                                                    dxfdoc.RemoveEntity(pt3_row(i), False) 'remove points
+                                                    MainForm.dxfdoc.RemoveEntity(pt3_row(i), False) 'remove points
                                                 End If
                                                 i -= 1
                                             Loop
@@ -660,7 +660,7 @@ Partial Public Class frmViewer
                                             i = lines_row.Count - 1
                                             Do While i >= 0
                                                 If lines_row(i).Layer.Name = LayerDeleted Then 'verify only on the layer selected on the cmbLayerEntity
-                                                    dxfdoc.RemoveEntity(lines_row(i), False)
+                                                    MainForm.dxfdoc.RemoveEntity(lines_row(i), False)
                                                 End If
                                                 i -= 1
                                             Loop
@@ -671,7 +671,7 @@ Partial Public Class frmViewer
                                             i = arcs_row.Count - 1
                                             Do While i >= 0
                                                 If arcs_row(i).Layer.Name = LayerDeleted Then 'verify only on the layer selected on the cmbLayerEntity
-                                                    dxfdoc.RemoveEntity(arcs_row(i), False)
+                                                    MainForm.dxfdoc.RemoveEntity(arcs_row(i), False)
                                                 End If
                                                 i -= 1
                                             Loop
@@ -682,7 +682,7 @@ Partial Public Class frmViewer
                                             i = circles_row.Count - 1
                                             Do While i >= 0
                                                 If circles_row(i).Layer.Name = LayerDeleted Then 'verify only on the layer selected on the cmbLayerEntity
-                                                    dxfdoc.RemoveEntity(circles_row(i), False)
+                                                    MainForm.dxfdoc.RemoveEntity(circles_row(i), False)
                                                 End If
                                                 i -= 1
                                             Loop
@@ -733,7 +733,7 @@ Partial Public Class frmViewer
 
     ''' <summary>
     ''' i must be the index of the row just added, so rows have to be added in order from 0. Cells
-    ''' are: 0 name, 1 colour, 2 entity count.
+    ''' are: 1 colour, 2 entity count, 3 ("Layer") name.
     ''' </summary>
     Private Sub dgvLayers_AddRowonLoad(ByVal name As String, ByVal c As System.Drawing.Color, ByVal cnt As Integer, ByVal i As Integer)
         '--- Try to add the layer name and color on the same row on the dgvLayers
@@ -744,9 +744,9 @@ Partial Public Class frmViewer
             myInvoke(dgvLayers, Sub()
                                     dgvLayers.Rows.Add()
                                 End Sub)
-            '--- Add the Layer Name - Cells(0)
+            '--- Add the Layer Name - Cells("Layer")
             myInvoke(dgvLayers, Sub()
-                                    dgvLayers.Rows.Item(i).Cells(0).Value = name
+                                    dgvLayers.Rows.Item(i).Cells("Layer").Value = name
                                 End Sub)
 
             '--- Add the color - to the cell - Cells(1) color or button
