@@ -154,7 +154,9 @@ Partial Public Class RalteNia_Form
     End Sub
 
     Private Sub raltenia_form_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' The location and size are restored before the layout is built.
+        ' The location and size are restored before the layout is built. Manual keeps Mono from
+        ' centring the form after Load, over the restored location.
+        Me.StartPosition = FormStartPosition.Manual
         Me.Location = My.Settings.MainFormLocation
         Me.Size = My.Settings.MainFormSize
         BuildSettingsLayout()

@@ -83,7 +83,10 @@ Public Class UCCNCplugin
                 Return
             End If
             If MyForm.WindowState = FormWindowState.Minimized Then MyForm.WindowState = FormWindowState.Normal
-            If ViewForm IsNot Nothing AndAlso Not ViewForm.IsDisposed AndAlso ViewForm.Visible Then ViewForm.BringToFront()
+            ' A hidden viewer is shown again the way the main form's Show Viewer button does it.
+            If ViewForm IsNot Nothing AndAlso Not ViewForm.IsDisposed Then
+                If ViewForm.Visible Then ViewForm.BringToFront() Else MyForm.btnViewer_Click(Nothing, EventArgs.Empty)
+            End If
             MyForm.BringToFront()
             MyForm.Activate()
             Return

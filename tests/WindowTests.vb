@@ -1,0 +1,69 @@
+Imports System.Reflection
+Imports MinoDor
+Imports Xunit
+
+''' <summary>The "open" button code, window positions, the settings pop-out windows and the links.</summary>
+Public Class WindowTests
+    Private Shared ReadOnly Property F As RalteNia_Form
+        Get
+            Return Plugin.Main
+        End Get
+    End Property
+
+    Private Shared Sub Click(c As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    <Fact>
+    Public Sub TheOpenButtonCodeShowsTheHiddenViewerWhenPressedOnTheHost()
+        Plugin.DialogHandler = Function(d)
+                                   If TypeOf d IsNot ConfigForm Then Return False
+                                   DirectCast(d.Controls.Find("nudButtonCode", True)(0), NumericUpDown).Value = 4242
+                                   DirectCast(d, ConfigForm).AcceptButton.PerformClick()
+                                   Return True
+                               End Function
+        Try
+            ' The button sits in the General Settings window, popped out of the main form.
+            Plugin.UiPost(Sub() Click(DirectCast(GetType(RalteNia_Form).GetProperty("btnConfigForm", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(F), Control)))
+            Assert.True(Plugin.WaitFor(Function() Plugin.Start.OpenButtonCode = 4242))
+            Plugin.Ui(Sub() F.btnViewer_Click(Nothing, EventArgs.Empty))
+            Assert.False(Plugin.Ui(Function() Plugin.Viewer.Visible))
+            Plugin.Ui(Sub() Plugin.Host.PressButton(4242))
+            Assert.True(Plugin.WaitFor(Function() Plugin.Viewer.Visible AndAlso F.btnViewer.Text = "Hide Viewer", 3000))
+        Finally
+            Plugin.DialogHandler = Nothing
+            If Not Plugin.Ui(Function() Plugin.Viewer.Visible) Then Plugin.Ui(Sub() F.btnViewer_Click(Nothing, EventArgs.Empty))
+            Plugin.Start.OpenButtonCode = 0
+            IO.File.Delete(Paths.pathXMLSettings & "OpenButtonCode.txt")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SavedWindowPositionsAreAppliedAtStart()
+        Assert.Equal(My.MySettings.Default.MainFormLocation, Plugin.Ui(Function() F.Location))
+        Assert.Equal(My.MySettings.Default.ViewFormLocation, Plugin.Ui(Function() Plugin.Viewer.Location))
+    End Sub
+
+    <Fact>
+    Public Sub GeneralSettingsOpensInItsOwnWindowOwnedByTheMainForm()
+        Dim item = Plugin.Ui(Function() DirectCast(F.msMain.Items("SettingsToolStripMenuItem"), ToolStripMenuItem).DropDownItems.Cast(Of ToolStripItem)().First(Function(i) i.Text = "General Settings..."))
+        Plugin.Ui(Sub() item.PerformClick())
+        Dim win = Plugin.Ui(Function() F.OwnedForms.FirstOrDefault(Function(o) o.Text = "MinoDor: General Settings"))
+        Assert.NotNull(win)
+        Try
+            Assert.True(Plugin.Ui(Function() win.Visible AndAlso win.Controls.Find("btnConfigForm", True).Length = 1))
+        Finally
+            Plugin.Ui(Sub() win.Hide())
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheLicenceAndWebsiteLinksSaySoWhenNoBrowserOpensThem()
+        For Each name In {"lnkRequestLicense", "lnkWebsite"}
+            Dim link = Plugin.Ui(Function() DirectCast(F.Controls.Find(name, True)(0), LinkLabel))
+            Dim shown = Plugin.SeenDuring(Sub() Plugin.Ui(Sub() GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(link, {New LinkLabelLinkClickedEventArgs(link.Links(0))})))
+            Assert.Contains("The link could not be opened", String.Join(" | ", shown))
+        Next
+        Assert.True(Plugin.Ui(Function() F.Visible))
+    End Sub
+End Class
