@@ -106,6 +106,14 @@ Public Module Plugin
                 Dim t As New Thread(AddressOf UiThread) With {.IsBackground = True, .Name = "plug-in UI"}
                 t.SetApartmentState(ApartmentState.STA)
                 t.Start()
+                ' The message loop ends before the test domain unloads, so no paint is cut off.
+                AddHandler AppDomain.CurrentDomain.DomainUnload, Sub()
+                                                                     Try
+                                                                         _marshal.Invoke(New Action(AddressOf Application.ExitThread))
+                                                                         t.Join(5000)
+                                                                     Catch ex As Exception
+                                                                     End Try
+                                                                 End Sub
                 _started.WaitOne()
                 Dim answerer As New Thread(AddressOf AnswerDialogs) With {.IsBackground = True}
                 answerer.Start()
