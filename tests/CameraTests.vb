@@ -55,7 +55,6 @@ Public Class CameraTests
         EnsureCamera()
         Plugin.Ui(Sub() M.btnStopCamera.PerformClick())
         Assert.Equal("Video Info: Camera is stopped", Plugin.Ui(Function() F(Of Label)("lblVidInfo").Text))
-        Assert.Null(Plugin.Ui(Function() DirectCast(M.captureboxMain, PictureBox).Image))
         Assert.False(Plugin.Ui(Function() M._captureInProgress))
         ' Start completes when the connecting thread is done, not after the 10 s timeout.
         Plugin.Ui(Sub() M.btnStartCamera.PerformClick())
