@@ -21,15 +21,6 @@ Public Class DefaultsTests
         Return DirectCast(GetType(RalteNia_Form).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(F), Control)
     End Function
 
-    Private Shared Property CircDiam As Decimal
-        Get
-            Return Plugin.Ui(Function() F.nudCircDiam.Value)
-        End Get
-        Set(v As Decimal)
-            Plugin.Ui(Sub() F.nudCircDiam.Value = v)
-        End Set
-    End Property
-
     ' Save current as defaults, answering INCH (Yes) or METRIC (No).
     Private Shared Function SaveAsDefaults(answer As String) As String
         Plugin.Answers("as the new defaults") = answer

@@ -51,6 +51,16 @@ Public Module Plugin
         End Get
     End Property
 
+    ''' <summary>The main form's circle diameter, a setting the settings tests change and read back.</summary>
+    Public Property CircDiam As Decimal
+        Get
+            Return Ui(Function() Main.nudCircDiam.Value)
+        End Get
+        Set(v As Decimal)
+            Ui(Sub() Main.nudCircDiam.Value = v)
+        End Set
+    End Property
+
     Public Sub Ui(action As Action)
         EnsureStarted()
         _marshal.Invoke(action)

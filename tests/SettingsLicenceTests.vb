@@ -27,15 +27,6 @@ Public Class SettingsLicenceTests
         Return GetType(RalteNia_Form).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(F)
     End Function
 
-    Private Shared Property CircDiam As Decimal
-        Get
-            Return Plugin.Ui(Function() F.nudCircDiam.Value)
-        End Get
-        Set(v As Decimal)
-            Plugin.Ui(Sub() F.nudCircDiam.Value = v)
-        End Set
-    End Property
-
     <Fact>
     Public Sub FreshMachineGetsTheFirstRunChoiceAndTheTrial()
         Assert.Contains(Plugin.Ui(Function() Plugin.Seen.ToList()), Function(s) s.Contains("No saved settings were found"))
