@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports MinoDor
 Imports Xunit
 
-''' <summary>Camera and detection jobs on camera 0 (a black 240x200 rectangle at (200,140) on white).</summary>
+''' <summary>Camera and detection jobs on camera 0 (a black 240x200 rectangle at (200,140) and a 20x20 mark at (560,400) on white).</summary>
 Public Class CameraTests
     Private Shared ReadOnly Property M As RalteNia_Form
         Get
@@ -63,14 +63,14 @@ Public Class CameraTests
     End Sub
 
     <Fact>
-    Public Sub FlipButtonsMirrorTheCamera()
-        EnsureCamera()
-        Plugin.Ui(Sub() F(Of Button)("btnFlipH").PerformClick())
-        Plugin.Ui(Sub() F(Of Button)("btnFlipV").PerformClick())
-        Assert.True(Plugin.Ui(Function() M._capture.FlipHorizontal AndAlso M._capture.FlipVertical))
-        Plugin.Ui(Sub() F(Of Button)("btnFlipH").PerformClick())
-        Plugin.Ui(Sub() F(Of Button)("btnFlipV").PerformClick())
-        Assert.False(Plugin.Ui(Function() M._capture.FlipHorizontal OrElse M._capture.FlipVertical))
+    Public Sub FlipButtonsMirrorTheShownFrame()
+        Dim box As PictureBox = M.captureboxMain
+        Dim flipBoth = Sub()
+                           F(Of Button)("btnFlipH").PerformClick()
+                           F(Of Button)("btnFlipV").PerformClick()
+                       End Sub
+        ' Both flips move the mark at (560,400)-(580,420) to (59,59)-(79,79).
+        WithView(M.rb_Capture, Function() Not Bright(Px(box, 69, 69)) AndAlso Bright(Px(box, 570, 410)), flipBoth, flipBoth)
     End Sub
 
     <Fact>

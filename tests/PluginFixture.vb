@@ -101,6 +101,8 @@ Public Module Plugin
     End Function
 
     Private _ready As Boolean
+    ''' <summary>At start: the main window's saved and actual location, then the viewer's.</summary>
+    Public StartLocations As Point()
 
     Private Sub EnsureStarted()
         If _ready Then Return
@@ -110,6 +112,7 @@ Public Module Plugin
                 Using bmp As New Bitmap(640, 480), g = Graphics.FromImage(bmp)
                     g.Clear(Color.White)
                     g.FillRectangle(Brushes.Black, 200, 140, 240, 200)
+                    g.FillRectangle(Brushes.Black, 560, 400, 20, 20)
                     bmp.Save(Path.Combine(CameraDir, "part.png"), Imaging.ImageFormat.Png)
                 End Using
                 Environment.SetEnvironmentVariable("MINODOR_CAMERA_DIR", CameraDir)
@@ -131,6 +134,7 @@ Public Module Plugin
                     Throw New TimeoutException("The plug-in's windows did not open: " & String.Join(" | ", Seen))
                 End If
                 Thread.Sleep(1000)
+                StartLocations = Ui(Function() {My.MySettings.Default.MainFormLocation, Main.Location, My.MySettings.Default.ViewFormLocation, Viewer.Location})
                 _ready = True
             End If
             If _startError IsNot Nothing Then Throw New Exception("The plug-in did not start", _startError)

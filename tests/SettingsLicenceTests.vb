@@ -128,13 +128,7 @@ Public Class SettingsLicenceTests
                                    End Sub, Nothing)
             Paths.url = url & "MinoDorVersion.txt"
             Try
-                Dim shown = Press(F.btnVersionCheck)
-                ' The code checks only when the machine has a network connection up.
-                If NetworkInformation.NetworkInterface.GetIsNetworkAvailable() Then
-                    Assert.Contains("A newer version of MinoDor is available: 99.0.0", shown)
-                Else
-                    Assert.Equal("", shown)
-                End If
+                Assert.Contains("A newer version of MinoDor is available: 99.0.0", Press(F.btnVersionCheck))
             Finally
                 Paths.url = oldUrl
             End Try

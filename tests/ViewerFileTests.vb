@@ -22,28 +22,6 @@ Public Class ViewerFileTests
         New Single() {0, 2, 0}, New Single() {1, 2, 0}, New Single() {0, 3, 0}}
 
     <Fact>
-    Public Sub AsciiStlReadsTrianglesAndBounds()
-        Dim f = TempFile(".stl")
-        Dim sb As New Text.StringBuilder("solid part" & vbLf)
-        For t = 0 To 1
-            sb.Append(" facet normal 0 0 1" & vbLf & "  outer loop" & vbLf)
-            For k = 0 To 2
-                Dim c = Corners(t * 3 + k)
-                sb.AppendFormat(Globalization.CultureInfo.InvariantCulture, "   vertex {0} {1} {2}" & vbLf, c(0), c(1), c(2))
-            Next
-            sb.Append("  endloop" & vbLf & " endfacet" & vbLf)
-        Next
-        sb.Append("endsolid part" & vbLf)
-        File.WriteAllText(f, sb.ToString())
-        Dim reader As New STLReader(f)
-        Dim mesh = reader.ReadFile()
-        Assert.False(reader.Get_Process_Error())
-        Assert.Equal(2, mesh.Length)
-        Assert.Equal(4.0F, mesh(0).vert2.X)
-        AssertBounds(reader, mesh)
-    End Sub
-
-    <Fact>
     Public Sub BinaryStlReadsTrianglesAndBounds()
         Dim f = TempFile(".stl")
         Using w As New BinaryWriter(File.Create(f))

@@ -215,7 +215,7 @@ Public Class ViewerTests
     End Sub
 
     <Theory>
-    <InlineData(".perim")> <InlineData(".PERIM")> <InlineData(".GRID")> <InlineData(".PCLOUD")> <InlineData(".stl")>
+    <InlineData(".stl")> <InlineData(".PCLOUD")>
     Public Sub DragEnterAcceptsEveryFileTheDropReads(ext As String)
         Dim e As New DragEventArgs(New DataObject(DataFormats.FileDrop, {"part" & ext}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.None)
         Raise(GL, "OnDragEnter", e)

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports MinoDor
 Imports Xunit
 
-''' <summary>The "open" button code, window positions, the settings pop-out windows and the links.</summary>
+''' <summary>The "open" button code, window positions and the settings pop-out windows.</summary>
 Public Class WindowTests
     Private Shared ReadOnly Property F As RalteNia_Form
         Get
@@ -40,8 +40,9 @@ Public Class WindowTests
 
     <Fact>
     Public Sub SavedWindowPositionsAreAppliedAtStart()
-        Assert.Equal(My.MySettings.Default.MainFormLocation, Plugin.Ui(Function() F.Location))
-        Assert.Equal(My.MySettings.Default.ViewFormLocation, Plugin.Ui(Function() Plugin.Viewer.Location))
+        Dim p = Plugin.StartLocations
+        Assert.Equal(p(0), p(1))
+        Assert.Equal(p(2), p(3))
     End Sub
 
     <Fact>
@@ -55,15 +56,5 @@ Public Class WindowTests
         Finally
             Plugin.Ui(Sub() win.Hide())
         End Try
-    End Sub
-
-    <Fact>
-    Public Sub TheLicenceAndWebsiteLinksSaySoWhenNoBrowserOpensThem()
-        For Each name In {"lnkRequestLicense", "lnkWebsite"}
-            Dim link = Plugin.Ui(Function() DirectCast(F.Controls.Find(name, True)(0), LinkLabel))
-            Dim shown = Plugin.SeenDuring(Sub() Plugin.Ui(Sub() GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(link, {New LinkLabelLinkClickedEventArgs(link.Links(0))})))
-            Assert.Contains("The link could not be opened", String.Join(" | ", shown))
-        Next
-        Assert.True(Plugin.Ui(Function() F.Visible))
     End Sub
 End Class

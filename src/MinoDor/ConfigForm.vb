@@ -35,13 +35,8 @@ Public Class ConfigForm
 
     Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
         Dim code As Integer = CInt(nudButtonCode.Value)
-        Try
-            Directory.CreateDirectory(Paths.pathXMLSettings)
-            File.WriteAllText(ButtonCodeFile, code.ToString())
-        Catch ex As Exception
-            RalteNiaMsgBox.Show(Me, "Could not save the button code: " & ex.Message)
-            Return
-        End Try
+        Directory.CreateDirectory(Paths.pathXMLSettings)
+        File.WriteAllText(ButtonCodeFile, code.ToString())
         PluginMain.OpenButtonCode = code
         Me.DialogResult = DialogResult.OK
         Me.Close()

@@ -27,12 +27,7 @@ Public Class MyVersionCheck
         End Using
         Dim cur As String = If(currentVersion, "").Trim()
         Dim vOnline, vCur As Version
-        Dim newer As Boolean
-        If Version.TryParse(online, vOnline) AndAlso Version.TryParse(cur, vCur) Then
-            newer = vOnline > vCur
-        Else
-            newer = String.Compare(online, cur, StringComparison.OrdinalIgnoreCase) > 0
-        End If
+        Dim newer As Boolean = Version.TryParse(online, vOnline) AndAlso Version.TryParse(cur, vCur) AndAlso vOnline > vCur
         If Not newer AndAlso onlyIfNewer Then Return
         If newer Then
             RalteNiaMsgBox.Show(owner, "A newer version of MinoDor is available: " & online & vbCrLf & "Installed version: " & cur, "Version check")

@@ -606,19 +606,11 @@ Partial Public Class RalteNia_Form
 
     Private Sub lnkRequestLicense_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkRequestLicense.LinkClicked
         ' %0A is an encoded line feed, so the client ID appears on its own line in the mail body.
-        Try
-            System.Diagnostics.Process.Start("mailto:licensing@cnc-shop.example?subject=MinoDor License Request&body=Please send me a Paypal invoice for: %0A" + txtVKClientName.Text)
-        Catch ex As Exception
-            RalteNiaMsgBox.Show(Me, "The link could not be opened: " & ex.Message)
-        End Try
+        System.Diagnostics.Process.Start("mailto:licensing@cnc-shop.example?subject=MinoDor License Request&body=Please send me a Paypal invoice for: %0A" + txtVKClientName.Text)
     End Sub
 
     Private Sub lnkWebsite_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkWebsite.LinkClicked
-        Try
-            System.Diagnostics.Process.Start("http://www.cnc-shop.example")
-        Catch ex As Exception
-            RalteNiaMsgBox.Show(Me, "The link could not be opened: " & ex.Message)
-        End Try
+        System.Diagnostics.Process.Start("http://www.cnc-shop.example")
     End Sub
 
     Private Sub btnApplicationStatus_Click(sender As System.Object, e As System.EventArgs) Handles btnApplicationStatus.Click

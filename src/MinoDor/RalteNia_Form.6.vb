@@ -32,7 +32,7 @@ Partial Public Class RalteNia_Form
 
 
 #Region "Global Declarations"
-    Public PluginMain As UCCNCplugin
+    Friend PluginMain As UCCNCplugin
     Public MustClose As Boolean = False
     Public lastWorkCoord As Integer = 0
     Public lastG68 As Integer = 0

@@ -38,7 +38,7 @@ Partial Public Class frmViewer
     Private colorGrid As Color = Color.Blue
     Private colorPerim As Color = Color.Red
 
-    Public LockCombo As Boolean = False
+    Friend LockCombo As Boolean = False
     Private LockDGV As Boolean = False
     Private lastG68 As Integer = 0
     Private lastThrProc As Boolean = False

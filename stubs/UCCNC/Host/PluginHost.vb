@@ -1,6 +1,6 @@
 ' Stand-in for the UCCNC host program (not the real host): loads a plug-in DLL, creates its start
 ' class UCCNCplugin and calls its events by name as the host does: properties, init with the Entry,
-' startup, the loop event about every 40 ms on its own thread, button presses, configure, shutdown.
+' startup, the loop event about every 40 ms on its own thread, button presses and shutdown.
 ' The host program (Program.vb) and the tests both start the plug-in through this class.
 Imports System.IO
 Imports System.Reflection
@@ -109,28 +109,11 @@ Public Class PluginHost
         End Try
     End Sub
 
-    Public Sub Configure()
-        CallEvent("Configure_event")
-    End Sub
-
-    Public Sub Showup()
-        CallEvent("Showup_event")
-    End Sub
-
     ''' <summary>The plug-in's windows still open (visible and not disposed).</summary>
     Public Function PluginForms() As List(Of Form)
         Return Application.OpenForms.Cast(Of Form)().Where(
             Function(f) f.GetType().Assembly Is PluginAssembly AndAlso Not f.IsDisposed AndAlso f.Visible).ToList()
     End Function
-
-    ''' <summary>Handles window messages for a while (tests).</summary>
-    Public Sub Pump(milliseconds As Integer)
-        Dim sw As Stopwatch = Stopwatch.StartNew()
-        Do While sw.ElapsedMilliseconds < milliseconds
-            Application.DoEvents()
-            Thread.Sleep(10)
-        Loop
-    End Sub
 
     ''' <summary>Runs the message loop until the plug-in's windows are gone.</summary>
     Public Sub RunUntilClosed()

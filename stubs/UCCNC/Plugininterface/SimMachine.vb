@@ -40,7 +40,6 @@ Friend NotInheritable Class SimMachine
     Private rotOn As Boolean, rotX As Double, rotY As Double, rotDeg As Double
     Private inReset As Boolean
     Private jogLed As Integer = 145
-    Private jogDisabled As Boolean
     Private stops As Integer
     Private ReadOnly moves As New Queue(Of Move)
     Private ReadOnly pending As New Dictionary(Of Integer, Double)
@@ -305,10 +304,8 @@ Friend NotInheritable Class SimMachine
         End SyncLock
     End Sub
 
+    ' Only the host's own jog buttons are disabled, and this machine has none: the UC100 jogs go on.
     Friend Sub DisableJog(disable As Boolean)
-        SyncLock gate
-            jogDisabled = disable ' the host's own jogging; the UC100 jogs are not affected
-        End SyncLock
     End Sub
 
     Friend Sub Status(text As String)
