@@ -23,9 +23,9 @@ Public Class PluginHost
         Return Path.Combine(Application.StartupPath, "plugins")
     End Function
 
-    ''' <summary>The first DLL in the folder that holds a start class, or Nothing.</summary>
-    Public Shared Function FindPlugin(Optional folder As String = Nothing) As String
-        folder = If(folder, PluginsFolder())
+    ''' <summary>The first DLL in the plugins folder that holds a start class, or Nothing.</summary>
+    Public Shared Function FindPlugin() As String
+        Dim folder As String = PluginsFolder()
         If Not Directory.Exists(folder) Then Return Nothing
         For Each dll As String In Directory.GetFiles(folder, "*.dll").OrderBy(Function(f) f)
             Try
