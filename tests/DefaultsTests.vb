@@ -51,20 +51,30 @@ Public Class DefaultsTests
     End Sub
 
     <Fact>
-    Public Sub SetDefaultsMmLoadsTheSavedDefaultsOrSaysThereAreNone()
-        Dim kept = CircDiam, units = PluginDefaultNames.DefaultsUnits
+    Public Sub AFreshStartAnsweredInchLoadsTheInchDefaults()
+        File.Delete(Paths.pathXMLSettings & "MinoDor.xml")
+        Plugin.Ui(Sub()
+                      F.nudJogStep.Value = 0
+                      Plugin.Viewer.btnBackgroundColor.BackColor = Color.White
+                  End Sub)
+        Plugin.Answers("No saved settings were found") = "Inch"
         Try
-            Assert.Contains("No metric defaults are available yet", Press(F.btnDefaultMM))
-            CircDiam = 0.42D
-            SaveAsDefaults("No")
-            CircDiam = 0.5D
-            Assert.Equal("", Press(F.btnDefaultMM))
-            Assert.Equal(0.42D, CircDiam)
-            Assert.Equal("mm", PluginDefaultNames.DefaultsUnits)
+            Plugin.Ui(Sub() F.LoadSettings())
         Finally
-            DropDefaults("mm")
-            PluginDefaultNames.DefaultsUnits = units
-            CircDiam = kept
+            Plugin.Answers.Remove("No saved settings were found")
+        End Try
+        Assert.Equal(0.1D, Plugin.Ui(Function() F.nudJogStep.Value))
+        Assert.Equal(Color.Black.ToArgb(), Plugin.Ui(Function() Plugin.Viewer.btnBackgroundColor.BackColor.ToArgb()))
+    End Sub
+
+    <Fact>
+    Public Sub SetDefaultsMmLoadsTheMetricDefaults()
+        Try
+            Assert.Equal("", Press(F.btnDefaultMM))
+            Assert.Equal(2.5D, Plugin.Ui(Function() F.nudJogStep.Value))
+            Assert.Equal(250D, Plugin.Ui(Function() Plugin.Viewer.nudGridSpan.Value))
+        Finally
+            Press(F.btnDefaultInch)
         End Try
     End Sub
 
