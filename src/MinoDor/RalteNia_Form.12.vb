@@ -268,8 +268,8 @@ Partial Public Class RalteNia_Form
                 RestoreOverlayColorsFromXml(path)
                 UpdateDetectView()
                 PluginDefaultNames.DefaultsUnits = "in"
-                If ViewForm IsNot Nothing Then
-                    ViewForm.setViewerDefaults()
+                If PluginMain.ViewForm IsNot Nothing Then
+                    PluginMain.ViewForm.setViewerDefaults()
                 End If
             Else
                 Using New Centered_MessageBox(Me)
@@ -293,8 +293,8 @@ Partial Public Class RalteNia_Form
                 RestoreOverlayColorsFromXml(path)
                 UpdateDetectView()
                 PluginDefaultNames.DefaultsUnits = "mm"
-                If ViewForm IsNot Nothing Then
-                    ViewForm.setViewerDefaults()
+                If PluginMain.ViewForm IsNot Nothing Then
+                    PluginMain.ViewForm.setViewerDefaults()
                 End If
             Else
                 Using New Centered_MessageBox(Me)
