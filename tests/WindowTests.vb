@@ -52,7 +52,9 @@ Public Class WindowTests
         Dim win = Plugin.Ui(Function() F.OwnedForms.FirstOrDefault(Function(o) o.Text = "MinoDor: General Settings"))
         Assert.NotNull(win)
         Try
-            Assert.True(Plugin.Ui(Function() win.Visible AndAlso win.Controls.Find("btnConfigForm", True).Length = 1))
+            Dim btn = Plugin.Ui(Function() win.Controls.Find("btnConfigForm", True).Single())
+            ' sized to its content: the button lies inside the window's client area
+            Assert.True(Plugin.Ui(Function() win.Visible AndAlso win.ClientRectangle.Contains(win.RectangleToClient(btn.RectangleToScreen(btn.ClientRectangle)))))
         Finally
             Plugin.Ui(Sub() win.Hide())
         End Try

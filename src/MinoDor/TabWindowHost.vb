@@ -17,9 +17,12 @@ Namespace MinoDor
         Private Const DockedMeasureWidth As Integer = 640
 
         ' Control.GetState is not public; it reads a control's own visible flag,
-        ' which stays set while its parent is hidden.
+        ' which stays set while its parent is hidden. Mono has no GetState; its field
+        ' is_visible holds the same flag.
         Private Shared ReadOnly GetStateMethod As MethodInfo =
           GetType(Control).GetMethod("GetState", BindingFlags.Instance Or BindingFlags.NonPublic)
+        Private Shared ReadOnly IsVisibleField As FieldInfo =
+          GetType(Control).GetField("is_visible", BindingFlags.Instance Or BindingFlags.NonPublic)
 
         Private ReadOnly mOwner As Form
         Private ReadOnly mWindowFont As Font
@@ -112,13 +115,15 @@ Namespace MinoDor
 
         ''' <summary>
         ''' Whether the control is shown when its parent is: its own visible
-        ''' flag, read through GetState, or Visible when that cannot be read.
+        ''' flag, read through GetState (or is_visible under Mono), or Visible when that cannot
+        ''' be read.
         ''' </summary>
         Private Shared Function IsShownWhenParentIs(ByVal c As Control) As Boolean
             Try
                 ' Visible reads false for every child while the window is hidden, so it cannot
-                ' drive the measuring. If GetState was not found, Invoke on Nothing throws and
-                ' Visible is used.
+                ' drive the measuring. If neither was found, Invoke on Nothing throws and Visible
+                ' is used.
+                If GetStateMethod Is Nothing AndAlso IsVisibleField IsNot Nothing Then Return CBool(IsVisibleField.GetValue(c))
                 Return CBool(GetStateMethod.Invoke(c, New Object() {2}))
             Catch
                 Return c.Visible
