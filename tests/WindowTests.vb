@@ -59,4 +59,15 @@ Public Class WindowTests
             Plugin.Ui(Sub() win.Hide())
         End Try
     End Sub
+
+    <Fact>
+    Public Sub HidingASidePanelAndShowingItAgainLeavesTheRunGoing()
+        For Each side In {New Control() {F.btnLeftPanelHide, F.pnlCamera}, New Control() {F.btnHideRightPanel, F.pnlRightSide}}
+            Dim full = Plugin.Ui(Function() side(1).Width)
+            Plugin.Ui(Sub() DirectCast(side(0), Button).PerformClick())
+            Assert.True(Plugin.WaitFor(Function() Not side(1).Visible))
+            Plugin.Ui(Sub() DirectCast(side(0), Button).PerformClick())
+            Assert.True(Plugin.WaitFor(Function() side(1).Visible AndAlso side(1).Width = full))
+        Next
+    End Sub
 End Class

@@ -438,7 +438,8 @@ Partial Public Class RalteNia_Form
     End Sub
     ''' <summary>
     ''' Applies the state at once, with no animation. Collapsing clears the size locks first,
-    ''' because a MinimumSize width would stop Width from reaching 0. Expanding only sets the flag
+    ''' because a MinimumSize width would stop Width from reaching 0, and turns AutoScroll off,
+    ''' because Mono's scroll bars throw at width 0. Expanding only sets the flag
     ''' and the label; width and visibility are left as they are.
     ''' </summary>
     Private Sub SetLeftPanelState(ByVal expand As Boolean)
@@ -454,6 +455,7 @@ Partial Public Class RalteNia_Form
         If expand = False Then
             pnlCamera.MinimumSize = Nothing
             pnlCamera.MaximumSize = Nothing
+            pnlCamera.AutoScroll = False
             pnlCamera.Width = 0
             pnlCamera.Visible = False
         End If
@@ -472,9 +474,10 @@ Partial Public Class RalteNia_Form
         pnlCamera.Visible = True
 
         ' For a Size, Nothing is Size.Empty, which removes the width locks so the timer can change
-        ' Width.
+        ' Width. AutoScroll stays off while the panel slides (Mono's scroll bars throw at width 0).
         pnlCamera.MinimumSize = Nothing
         pnlCamera.MaximumSize = Nothing
+        pnlCamera.AutoScroll = False
 
         tmrLeftPanelSlide.Start()
     End Sub
@@ -501,6 +504,7 @@ Partial Public Class RalteNia_Form
             ' and MaximumSize leaves the height unconstrained.
             pnlCamera.MinimumSize = New Size(mLeftPanelFullWidth, 0)
             pnlCamera.MaximumSize = New Size(mLeftPanelFullWidth, 0)
+            pnlCamera.AutoScroll = True
         End If
     End Sub
 
@@ -523,6 +527,7 @@ Partial Public Class RalteNia_Form
         If expand = False Then
             pnlRightSide.MinimumSize = Nothing
             pnlRightSide.MaximumSize = Nothing
+            pnlRightSide.AutoScroll = False
             pnlRightSide.Width = 0
             pnlRightSide.Visible = False
         End If
@@ -543,6 +548,7 @@ Partial Public Class RalteNia_Form
 
         pnlRightSide.MinimumSize = Nothing
         pnlRightSide.MaximumSize = Nothing
+        pnlRightSide.AutoScroll = False
 
         tmrRightPanelSlide.Start()
     End Sub
@@ -564,6 +570,7 @@ Partial Public Class RalteNia_Form
 
             pnlRightSide.MinimumSize = New Size(mRightPanelFullWidth, 0)
             pnlRightSide.MaximumSize = New Size(mRightPanelFullWidth, 0)
+            pnlRightSide.AutoScroll = True
         End If
     End Sub
 
