@@ -39,6 +39,19 @@ Public Class WindowTests
     End Sub
 
     <Fact>
+    Public Sub HideViewerLeavesNoViewerWindowOnScreen()
+        Plugin.Ui(Sub() F.btnViewer_Click(Nothing, EventArgs.Empty))
+        Try
+            Assert.Equal("Show Viewer", Plugin.Ui(Function() F.btnViewer.Text))
+            ' Mono's own record of whether the viewer's X window is mapped
+            Dim hwnd = Type.GetType("System.Windows.Forms.Hwnd, System.Windows.Forms")
+            Assert.False(Plugin.Ui(Function() CBool(hwnd.GetProperty("Mapped").GetValue(hwnd.GetMethod("ObjectFromHandle").Invoke(Nothing, {Plugin.Viewer.Handle})))))
+        Finally
+            Plugin.Ui(Sub() F.btnViewer_Click(Nothing, EventArgs.Empty))
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SavedWindowPositionsAreAppliedAtStart()
         Dim p = Plugin.StartLocations
         Assert.Equal(p(0), p(1))

@@ -627,9 +627,11 @@ Partial Public Class RalteNia_Form
                         My.Settings.ViewFormShowing = False
                         My.Settings.Save()
                     End If
-                    ' if so then hide it, disable the timer, and release the magnet handle
-                    PluginMain.ViewForm.Hide()
+                    ' if so then hide it, disable the timer, and release the magnet handle.
+                    ' ShowInTaskbar goes first: changing it recreates the window (under Mono
+                    ' shown again).
                     PluginMain.ViewForm.ShowInTaskbar = False
+                    PluginMain.ViewForm.Hide()
                     ' The update timer is stopped while the viewer is hidden and restarted on
                     ' show.
                     PluginMain.ViewForm.updateTimer.Enabled = False
