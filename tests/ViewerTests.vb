@@ -106,6 +106,18 @@ Public Class ViewerTests
     End Sub
 
     <Fact>
+    Public Sub DoubleClickOnALayersColourCellRecoloursTheLayer()
+        OpenTestDxf()
+        Plugin.Answers("Color") = "OK" ' a new colour dialog holds black
+        Try
+            Raise(V.dgvLayers, "OnCellDoubleClick", New DataGridViewCellEventArgs(1, GridRow("A").Index))
+        Finally
+            Plugin.Answers.Remove("Color")
+        End Try
+        Assert.Equal(New netDxf.AciColor(0, 0, 0).ToColor(), Doc.GetLayer("A").Color.ToColor()) ' the palette's nearest to black
+    End Sub
+
+    <Fact>
     Public Sub GridDeleteRemovesTheLayerAndItsEntitiesFromTheOpenDocument()
         OpenTestDxf()
         Dim rows = Plugin.Ui(Function() V.dgvLayers.Rows.Count)

@@ -23,7 +23,7 @@ Partial Public Class frmViewer
 
 #Region "Layers and Entity Tab"
 
-    Private Sub dgvLayers_CellContentDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvLayers.CellContentDoubleClick
+    Private Sub dgvLayers_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvLayers.CellDoubleClick
         Try
             If e.ColumnIndex = 1 Then
                 ' Only this branch writes a name into column 3, and it only restyles the button
