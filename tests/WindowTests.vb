@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports MinoDor
 Imports Xunit
 
-''' <summary>The "open" button code, window positions and the settings pop-out windows.</summary>
+''' <summary>The "open" button code, window positions, the settings pop-out windows, the side panels and the pins.</summary>
 Public Class WindowTests
     Private Shared ReadOnly Property F As RalteNia_Form
         Get
@@ -81,6 +81,20 @@ Public Class WindowTests
             Assert.True(Plugin.WaitFor(Function() Not side(1).Visible))
             Plugin.Ui(Sub() DirectCast(side(0), Button).PerformClick())
             Assert.True(Plugin.WaitFor(Function() side(1).Visible AndAlso side(1).Width = full))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub BothPinsSetTopMostAndLoadTheirIcon()
+        For Each pin In {True, False}
+            Dim icons = Plugin.Ui(Function() {Plugin.Viewer.tsbPinTopmost.Image, F.cbTopMost.BackgroundImage})
+            Dim shown = Plugin.SeenDuring(Sub() Plugin.Ui(Sub()
+                                                              Plugin.Viewer.tsbPinTopmost.PerformClick()
+                                                              F.cbTopMost.Checked = pin
+                                                          End Sub))
+            Assert.Empty(shown)
+            Assert.True(Plugin.Ui(Function() Plugin.Viewer.TopMost = pin AndAlso F.TopMost = pin))
+            Assert.True(Plugin.Ui(Function() Plugin.Viewer.tsbPinTopmost.Image IsNot icons(0) AndAlso F.cbTopMost.BackgroundImage IsNot icons(1)))
         Next
     End Sub
 End Class

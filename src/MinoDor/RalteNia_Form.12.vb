@@ -111,8 +111,9 @@ Partial Public Class RalteNia_Form
         Try
             Dim pinImage As Image
             ' Image.FromFile keeps the file locked until the image is disposed. Copying it into a
-            ' new Bitmap inside the Using releases the file at once.
-            Using tempImage As Image = Image.FromFile(Paths.imagefolder + "icons\" & If(pinned, "pinned.png", "unpinned.png"))
+            ' new Bitmap inside the Using releases the file at once. GetFullPath gives the path in
+            ' the system's own form, as Mono hands the name to GDI+ unmapped.
+            Using tempImage As Image = Image.FromFile(IO.Path.GetFullPath(Paths.imagefolder + "icons\" & If(pinned, "pinned.png", "unpinned.png")))
                 pinImage = New Bitmap(tempImage)
             End Using
             cbTopMost.BackgroundImage = pinImage

@@ -430,15 +430,16 @@ Partial Public Class frmViewer
             Me.TopMost = True
             Try
                 ' The icon is read from disk on every click. A failed read is shown in full to the
-                ' user.
-                tsbPinTopmost.Image = Drawing.Image.FromFile(Paths.imagefolder + "icons\pinned.png")
+                ' user. GetFullPath gives the path in the system's own form, as Mono hands the
+                ' name to GDI+ unmapped.
+                tsbPinTopmost.Image = Drawing.Image.FromFile(IO.Path.GetFullPath(Paths.imagefolder + "icons\pinned.png"))
             Catch ex As Exception
                 RalteNiaMsgBox.Show(ex.ToString)
             End Try
         Else
             Me.TopMost = False
             Try
-                tsbPinTopmost.Image = Drawing.Image.FromFile(Paths.imagefolder + "icons\unpinned.png")
+                tsbPinTopmost.Image = Drawing.Image.FromFile(IO.Path.GetFullPath(Paths.imagefolder + "icons\unpinned.png"))
             Catch ex As Exception
                 RalteNiaMsgBox.Show(ex.ToString)
             End Try
