@@ -38,10 +38,10 @@ Partial Class ConfigForm
         '
         'nudButtonCode
         '
-        Me.nudButtonCode.Location = New System.Drawing.Point(200, 12)
+        Me.nudButtonCode.Location = New System.Drawing.Point(212, 12)
         Me.nudButtonCode.Maximum = New Decimal(New Integer() {99999, 0, 0, 0})
         Me.nudButtonCode.Name = "nudButtonCode"
-        Me.nudButtonCode.Size = New System.Drawing.Size(80, 20)
+        Me.nudButtonCode.Size = New System.Drawing.Size(68, 20)
         Me.nudButtonCode.TabIndex = 0
         '
         'lblHint
