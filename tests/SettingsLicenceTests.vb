@@ -134,4 +134,18 @@ Public Class SettingsLicenceTests
             End Try
         End Using
     End Sub
+
+    <Fact>
+    Public Sub CheckForNewVersionShowsNothingWhenTheServerCannotBeReached()
+        Dim probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
+        probe.Start()
+        Dim oldUrl = Paths.url
+        Paths.url = "http://" & IPAddress.Loopback.ToString() & ":" & DirectCast(probe.LocalEndpoint, IPEndPoint).Port & "/MinoDorVersion.txt"
+        probe.Stop() ' nothing listens there now
+        Try
+            Assert.Equal("", Press(F.btnVersionCheck))
+        Finally
+            Paths.url = oldUrl
+        End Try
+    End Sub
 End Class

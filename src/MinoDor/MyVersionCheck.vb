@@ -1,5 +1,5 @@
 Imports System.Net
-Imports System.Net.NetworkInformation
+Imports System.Net.Sockets
 
 Namespace MinoDor
 ''' <summary>
@@ -8,11 +8,19 @@ Namespace MinoDor
 Public Class MyVersionCheck
 
     ''' <summary>
-    ''' True when the machine has a network interface that is up (loopback and tunnels do not
-    ''' count). No outside address is contacted.
+    ''' True when the version server (Paths.url), or the proxy that WebClient would use for it,
+    ''' takes a connection within 3 seconds.
     ''' </summary>
     Public Function IsConnectedToInternet(owner As Form) As Boolean
-        Return NetworkInterface.GetIsNetworkAvailable()
+        Dim server As New Uri(Paths.url)
+        If WebRequest.DefaultWebProxy IsNot Nothing Then server = WebRequest.DefaultWebProxy.GetProxy(server)
+        Using client As New TcpClient()
+            Try
+                Return client.ConnectAsync(server.Host, server.Port).Wait(3000)
+            Catch ex As Exception
+                Return False
+            End Try
+        End Using
     End Function
 
     ''' <summary>
