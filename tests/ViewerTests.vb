@@ -226,6 +226,16 @@ Public Class ViewerTests
         Assert.Empty(frmViewer.modelVAOList)
     End Sub
 
+    <Fact>
+    Public Sub DroppedFileThatIsNotAnStlTakesTheCodesErrorBranch()
+        Dim path = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".stl")
+        File.WriteAllText(path, "this is not an stl")
+        Raise(GL, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, {path}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.None))
+        Assert.Null(frmViewer.modelVAO) ' set by the read, then dropped by the error branch
+        Assert.True(Plugin.Ui(Function() V.Visible))
+        Plugin.Ui(Sub() V.ClostItemsClearViewToolStripMenuItem.PerformClick())
+    End Sub
+
     <Theory>
     <InlineData(".stl")> <InlineData(".PCLOUD")>
     Public Sub DragEnterAcceptsEveryFileTheDropReads(ext As String)

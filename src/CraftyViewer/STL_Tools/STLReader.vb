@@ -41,13 +41,16 @@ Public Class STLReader
         Return meshList.ToArray
     End Function
 
+    ' An empty mesh (a failed read) has both bounds at the origin.
     Public Function GetMinMeshPosition(meshArray() As TriangleMesh) As Vector3
         Dim verts = AllVertices(meshArray)
+        If verts.Count = 0 Then Return New Vector3(0, 0, 0)
         Return New Vector3(verts.Min(Function(v) v.X), verts.Min(Function(v) v.Y), verts.Min(Function(v) v.Z))
     End Function
 
     Public Function GetMaxMeshPosition(meshArray() As TriangleMesh) As Vector3
         Dim verts = AllVertices(meshArray)
+        If verts.Count = 0 Then Return New Vector3(0, 0, 0)
         Return New Vector3(verts.Max(Function(v) v.X), verts.Max(Function(v) v.Y), verts.Max(Function(v) v.Z))
     End Function
 
