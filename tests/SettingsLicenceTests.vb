@@ -54,6 +54,26 @@ Public Class SettingsLicenceTests
         Press(F.btnSaveSettings)
     End Sub
 
+    <Fact>
+    Public Sub FirstRunImportOfAFileThatIsNotXmlSaysCouldNotLoad()
+        Dim live = Paths.pathXMLSettings & "MinoDor.xml", bad = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xml")
+        File.WriteAllText(bad, "these are not settings")
+        If File.Exists(live) Then File.Move(live, bad & ".live")
+        Plugin.Answers("No saved settings were found") = "Import file..."
+        Plugin.DialogHandler = Function(d)
+                                   Dim box = Plugin.Descendants(d).OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                                   If box Is Nothing Then Return False
+                                   box.Text = bad : DirectCast(d.AcceptButton, Button).PerformClick() : Return True
+                               End Function
+        Try
+            Assert.Contains("Could not load " & bad, String.Join(" | ", Plugin.SeenDuring(Sub() Plugin.Ui(Sub() F.LoadSettings()))))
+        Finally
+            Plugin.DialogHandler = Nothing
+            Plugin.Answers.Remove("No saved settings were found")
+            If File.Exists(bad & ".live") Then File.Move(bad & ".live", live)
+        End Try
+    End Sub
+
     Private Shared Function LicenceKey() As RegistryKey
         ' Opened under the name the code reads it by (Mono caches a key's values per name).
         Return Registry.CurrentUser.OpenSubKey("Software\\" & CStr(Field("kstrRegSubKeyName")), True)

@@ -10,7 +10,7 @@ Imports System.Xml
 ''' Writes one &lt;Control Name="..."&gt; element per named control holding a value, nested as
 ''' the controls are, under a &lt;Settings&gt; root; a colour button's BackColor is a &lt;Color&gt;
 ''' child holding the signed ARGB integer. Reading applies the values back and counts what it
-''' cannot apply in LoadProblems instead of throwing.
+''' cannot apply in LoadProblems instead of throwing; a file that can't be read as XML throws.
 ''' </summary>
 Public Class FormSerialisor
 
@@ -105,11 +105,7 @@ Public Class FormSerialisor
         mLoaded = 0
         LoadProblems.Clear()
         Dim doc As New XmlDocument() With {.XmlResolver = Nothing}
-        Try
-            doc.Load(xmlPath)
-        Catch ex As Exception
-            LoadProblems.Add("cannot read " & xmlPath & ": " & ex.Message)
-        End Try
+        doc.Load(xmlPath)
         If doc.DocumentElement IsNot Nothing Then
             ' The form's alias table (old name -> current name), found by property name.
             Dim aliases As IDictionary(Of String, String) = Nothing
