@@ -54,6 +54,8 @@ Public Class CameraTests
         Assert.Equal("part", Plugin.Ui(Function() M.cbCamIndex.Text))
         EnsureCamera()
         Plugin.Ui(Sub() M.btnStopCamera.PerformClick())
+        Threading.Thread.Sleep(500) ' a frame in progress at Stop has ended by now
+        Assert.Null(Plugin.Ui(Function() DirectCast(M.captureboxMain, PictureBox).Image))
         Assert.Equal("Video Info: Camera is stopped", Plugin.Ui(Function() F(Of Label)("lblVidInfo").Text))
         Assert.False(Plugin.Ui(Function() M._captureInProgress))
         ' Start completes when the connecting thread is done, not after the 10 s timeout.

@@ -283,8 +283,8 @@ Partial Public Class RalteNia_Form
             If s.CrosshairsOn Then drawreticle(_outputFrame, s)
             If s.OverlayDROOn Then DROonDisplay(_outputFrame, UC.GetXpos, UC.GetYpos, UC.GetZpos, s)
 
-            ' lockVid is held while setScreens swaps the image boxes.
-            If lockVid Then Return
+            ' lockVid is held while setScreens swaps the image boxes; a frame that Stop overtook is not shown.
+            If lockVid OrElse Not _captureInProgress Then Return
             If s.MultiViewOn Then
                 CaptureBoxTL.Image = _frame
                 CaptureBoxTR.Image = If(s.HsvModeOn, binary, _grayFrame)
