@@ -178,6 +178,19 @@ Public Class TraceDxfTests
     End Sub
 
     <Fact>
+    Public Sub TwoSavesWriteOneCsvHeader()
+        Fresh()
+        MoveTo(1, 1) : Key(Keys.F10)
+        MoveTo(2, 1) : Key(Keys.F10) ' the first point has no CSV row
+        Dim file = TempDxf()
+        Typing("Save", file, Sub() Click("btnDXFSave"))
+        MoveTo(3, 1) : Key(Keys.F10)
+        Click("btnDXFSave") ' saved again to the same file
+        Dim csv = IO.File.ReadAllLines(Path.ChangeExtension(file, ".csv"))
+        Assert.Equal({1, 2}, {csv.Count(Function(l) l.StartsWith("Measurement")), csv.Count(Function(l) l.StartsWith("Manual Recorded Pt."))})
+    End Sub
+
+    <Fact>
     Public Sub BreakRecordsAMarkerAndZeroPlaneRecordsZZero()
         Fresh()
         Plugin.Ui(Sub() M().cbZeroPlaneZ.Checked = True)

@@ -949,9 +949,8 @@ Partial Public Class RalteNia_Form
 
                 Try
 
-                    sbCSV.Insert(0, ("Measurement, Xpos1, Ypos1, Zpos, Xpos2, Ypos2, XCenter, YCenter, Pocket Width, " +
-                                     "PocketHeight, Angle, Edge Delt., Diameter, Roundness").ToString + Environment.NewLine)
-                    System.IO.File.WriteAllText(csvSavePath, sbCSV.ToString)
+                    System.IO.File.WriteAllText(csvSavePath, ("Measurement, Xpos1, Ypos1, Zpos, Xpos2, Ypos2, XCenter, YCenter, Pocket Width, " +
+                                     "PocketHeight, Angle, Edge Delt., Diameter, Roundness").ToString + Environment.NewLine + sbCSV.ToString)
 
                 Catch ex2 As Exception
 
