@@ -47,7 +47,7 @@ Partial Public Class RalteNia_Form
 
 #Region "camera declarations"
     Private Shared _frame As Mat
-    Public _capture As VideoCapture = Nothing
+    Friend _capture As VideoCapture = Nothing
     Dim lockVid As Boolean = False
     Dim colorLine2 As MCvScalar = New MCvScalar(0, 255, 0)
     Dim colorLine1 As MCvScalar = New MCvScalar(255, 0, 0)
