@@ -95,51 +95,40 @@ Public Class CameraTests
         Assert.True(Plugin.Ui(Function() box.Visible AndAlso Not M.tablepanelMultiView.Visible))
     End Sub
 
+    ''' <summary>Turns one overlay on in the composite view, drawn in colour, runs the check, then puts the switch and its colour back.</summary>
+    Private Shared Sub WithOverlay(switch As CheckBox, colourButton As Button, colour As Color, check As Func(Of Boolean))
+        Dim old = Plugin.Ui(Function() colourButton.BackColor)
+        WithView(M.rb_CompOutput, check,
+                 Sub()
+                     colourButton.BackColor = colour
+                     switch.Checked = True
+                 End Sub,
+                 Sub()
+                     switch.Checked = False
+                     colourButton.BackColor = old
+                 End Sub)
+    End Sub
+
     <Fact>
     Public Sub LineDetectorDrawsTheRectanglesSidesAndReadsOut()
         Dim box As PictureBox = M.captureboxMain
-        Dim old = Plugin.Ui(Function() M.btnLineColor.BackColor)
-        WithView(M.rb_CompOutput, Function() Enumerable.Range(196, 9).Any(Function(x) Px(box, x, 240) = Color.FromArgb(0, 255, 0)) AndAlso
-                                             F(Of Label)("errorXLabel").Text.StartsWith("Cur X Error="),
-                 Sub()
-                     M.btnLineColor.BackColor = Color.FromArgb(0, 255, 0)
-                     M.cbLineDetect.Checked = True
-                 End Sub,
-                 Sub()
-                     M.cbLineDetect.Checked = False
-                     M.btnLineColor.BackColor = old
-                 End Sub)
+        WithOverlay(M.cbLineDetect, M.btnLineColor, Color.FromArgb(0, 255, 0),
+                    Function() Enumerable.Range(196, 9).Any(Function(x) Px(box, x, 240) = Color.FromArgb(0, 255, 0)) AndAlso
+                               F(Of Label)("errorXLabel").Text.StartsWith("Cur X Error="))
     End Sub
 
     <Fact>
     Public Sub ContourDetectorTargetsTheRectanglesCentre()
         Dim box As PictureBox = M.captureboxMain
-        Dim old = Plugin.Ui(Function() M.btnTargetColor.BackColor)
-        WithView(M.rb_CompOutput, Function() Px(box, 320, 240) = Color.FromArgb(255, 0, 255),
-                 Sub()
-                     M.btnTargetColor.BackColor = Color.FromArgb(255, 0, 255)
-                     M.cbContourDetect.Checked = True
-                 End Sub,
-                 Sub()
-                     M.cbContourDetect.Checked = False
-                     M.btnTargetColor.BackColor = old
-                 End Sub)
+        WithOverlay(M.cbContourDetect, M.btnTargetColor, Color.FromArgb(255, 0, 255), Function() Px(box, 320, 240) = Color.FromArgb(255, 0, 255))
     End Sub
 
     <Fact>
     Public Sub OverlaysDrawCrosshairsInTheirColour()
         Dim box As PictureBox = M.captureboxMain
-        Dim old = Plugin.Ui(Function() M.btnCrosshairColor.BackColor)
         ' The horizontal hair crosses the white margin at the frame's middle row.
-        WithView(M.rb_CompOutput, Function() Px(box, 20, 240) = Color.FromArgb(0, 0, 255) AndAlso Bright(Px(box, 20, 200)),
-                 Sub()
-                     M.btnCrosshairColor.BackColor = Color.FromArgb(0, 0, 255)
-                     M.cbCrosshairs.Checked = True
-                 End Sub,
-                 Sub()
-                     M.cbCrosshairs.Checked = False
-                     M.btnCrosshairColor.BackColor = old
-                 End Sub)
+        WithOverlay(M.cbCrosshairs, M.btnCrosshairColor, Color.FromArgb(0, 0, 255),
+                    Function() Px(box, 20, 240) = Color.FromArgb(0, 0, 255) AndAlso Bright(Px(box, 20, 200)))
     End Sub
 
     <Fact>

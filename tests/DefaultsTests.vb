@@ -57,12 +57,7 @@ Public Class DefaultsTests
                       F.nudJogStep.Value = 0
                       Plugin.Viewer.btnBackgroundColor.BackColor = Color.White
                   End Sub)
-        Plugin.Answers("No saved settings were found") = "Inch"
-        Try
-            Plugin.Ui(Sub() F.LoadSettings())
-        Finally
-            Plugin.Answers.Remove("No saved settings were found")
-        End Try
+        Plugin.Answer("No saved settings were found", "Inch", Sub() Plugin.Ui(Sub() F.LoadSettings()))
         Assert.Equal(0.1D, Plugin.Ui(Function() F.nudJogStep.Value))
         Assert.Equal(Color.Black.ToArgb(), Plugin.Ui(Function() Plugin.Viewer.btnBackgroundColor.BackColor.ToArgb()))
     End Sub

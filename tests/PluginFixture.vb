@@ -86,6 +86,16 @@ Public Module Plugin
         Return False
     End Function
 
+    ''' <summary>Runs the action with dialogs that hold fragment answered by button.</summary>
+    Public Sub Answer(fragment As String, button As String, action As Action)
+        Answers(fragment) = button
+        Try
+            action()
+        Finally
+            Answers.Remove(fragment)
+        End Try
+    End Sub
+
     ''' <summary>The dialogs seen since the call, after a short settle.</summary>
     Public Function SeenDuring(action As Action, Optional settleMs As Integer = 300) As List(Of String)
         Dim n As Integer

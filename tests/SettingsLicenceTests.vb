@@ -44,12 +44,7 @@ Public Class SettingsLicenceTests
         Assert.Equal(0.35D, CircDiam)
         CircDiam = 0.5D
         File.WriteAllText(live, "<damaged")
-        Plugin.Answers("is damaged or empty") = "Yes"
-        Try
-            Plugin.Ui(Sub() F.LoadSettings())
-        Finally
-            Plugin.Answers.Remove("is damaged or empty")
-        End Try
+        Plugin.Answer("is damaged or empty", "Yes", Sub() Plugin.Ui(Sub() F.LoadSettings()))
         Assert.Equal(0.35D, CircDiam)
         Press(F.btnSaveSettings)
     End Sub
@@ -129,13 +124,18 @@ Public Class SettingsLicenceTests
         Assert.Contains("Manual 'MinoDor-Manual.html' not found", Press(F.btnHELP))
     End Sub
 
-    <Fact>
-    Public Sub CheckForNewVersionReadsTheVersionFile()
+    ''' <summary>An http address on this machine where nothing listens.</summary>
+    Private Shared Function FreeLoopbackUrl() As String
         Dim probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
         probe.Start()
         Dim port = DirectCast(probe.LocalEndpoint, IPEndPoint).Port
         probe.Stop()
-        Dim url = "http://" & IPAddress.Loopback.ToString() & ":" & port & "/"
+        Return "http://" & IPAddress.Loopback.ToString() & ":" & port & "/"
+    End Function
+
+    <Fact>
+    Public Sub CheckForNewVersionReadsTheVersionFile()
+        Dim url = FreeLoopbackUrl()
         Dim oldUrl = Paths.url
         Using server As New HttpListener()
             server.Prefixes.Add(url)
@@ -157,11 +157,8 @@ Public Class SettingsLicenceTests
 
     <Fact>
     Public Sub CheckForNewVersionShowsNothingWhenTheServerCannotBeReached()
-        Dim probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
-        probe.Start()
         Dim oldUrl = Paths.url
-        Paths.url = "http://" & IPAddress.Loopback.ToString() & ":" & DirectCast(probe.LocalEndpoint, IPEndPoint).Port & "/MinoDorVersion.txt"
-        probe.Stop() ' nothing listens there now
+        Paths.url = FreeLoopbackUrl() & "MinoDorVersion.txt"
         Try
             Assert.Equal("", Press(F.btnVersionCheck))
         Finally

@@ -51,12 +51,6 @@ Public Class TraceDxfTests
         Plugin.DialogHandler = Nothing
     End Sub
 
-    Private Shared Sub Answer(fragment As String, button As String, action As Action)
-        Plugin.Answers(fragment) = button
-        action()
-        Plugin.Answers.Remove(fragment)
-    End Sub
-
     Private Shared Function TempDxf() As String
         Return Path.Combine(Path.GetTempPath(), "t" & Guid.NewGuid().ToString("N").Substring(0, 8) & ".dxf")
     End Function
