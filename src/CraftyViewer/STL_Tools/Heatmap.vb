@@ -128,10 +128,16 @@ Public Class Heatmap
         Return GetCoordinates(Index.Item1, Index.Item2)
     End Function
     ''' <summary>
-    ''' Any exception is swallowed. An empty list makes the Min and Max calls throw, so Min, Max and
-    ''' the heights keep their previous values.
+    ''' Any exception is swallowed. An empty list resets Min, Max and the heights to opposite
+    ''' extremes, so no point lies within the map.
     ''' </summary>
     Public Sub Update()
+        If MapPointsList.Count = 0 Then
+            _Min = New Vector3(Single.MaxValue, Single.MaxValue, Single.MaxValue)
+            _Max = New Vector3(Single.MinValue, Single.MinValue, Single.MinValue)
+            _MinHeight = Double.MaxValue
+            _MaxHeight = Double.MinValue
+        End If
         Try
             SortMapToArray(MapPointsList.ToArray)
             GetMinMeshPosition(MapPointsList.ToArray())
@@ -188,9 +194,9 @@ Public Class Heatmap
                     Try
 
                         FileNamestring = saveFile.FileName
-                        ' Every write appends, so picking an existing file adds to its contents
-                        ' instead of replacing them.
-                        My.Computer.FileSystem.WriteAllText(FileNamestring, "X, Y, Z" & Environment.NewLine, True)
+                        ' The header write replaces any existing contents, then each point is
+                        ' appended.
+                        My.Computer.FileSystem.WriteAllText(FileNamestring, "X, Y, Z" & Environment.NewLine, False)
                         For Each ProbePt In MapPointsList
                             My.Computer.FileSystem.WriteAllText(FileNamestring, ProbePt.x & "," & ProbePt.y & "," & ProbePt.z & Environment.NewLine, True)
                         Next
@@ -211,7 +217,7 @@ Public Class Heatmap
     Public Function SortMapToArray(PtList As Vector3()) As Boolean
         Dim ListSuccess As Boolean = True
         Dim xList As New List(Of Double), yList As New List(Of Double)
-        Dim x, y As Integer, tZ As Double
+        Dim x, y As Integer, tZ As Double?
         Dim countX As Integer = 0, countY As Integer = 0
         For x = 0 To PtList.Length - 1
             If Not xList.Contains(PtList(x).x) Then
@@ -235,11 +241,12 @@ Public Class Heatmap
         For x = 0 To countX - 1
             For y = 0 To countY - 1
                 ' When several points share an X/Y pair, the last one in the list sets the height.
+                tZ = Nothing
                 For Each ProbePt In PtList
                     If ProbePt.x = xList(x) AndAlso ProbePt.y = yList(y) Then tZ = ProbePt.z
 
                 Next
-                myArray(x, y) = CDbl(tZ)
+                myArray(x, y) = tZ
             Next
 
         Next
