@@ -36,9 +36,9 @@ Namespace netDxf
             Return Math.Sqrt((v.X - u.X) * (v.X - u.X) + (v.Y - u.Y) * (v.Y - u.Y))
         End Function
 
-        ''' <summary>Direction of the line from u to v, in radians from +X, in [0, 2π).</summary>
-        Public Shared Function AngleBetween(u As Vector2, v As Vector2) As Double
-            Dim a As Double = Math.Atan2(v.Y - u.Y, v.X - u.X)
+        ''' <summary>Direction of the vector u, in radians from +X, in [0, 2π).</summary>
+        Public Shared Function Angle(u As Vector2) As Double
+            Dim a As Double = Math.Atan2(u.Y, u.X)
             Return If(a < 0, a + 2 * Math.PI, a)
         End Function
 

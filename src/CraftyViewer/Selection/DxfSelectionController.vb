@@ -1431,10 +1431,10 @@ Namespace CraftyViewer.Selection
                 ' the chord and the line from point1 to the centre. For a half circle it is 0, so
                 ' the centre lies on the chord.
                 Dim startAngle As Double = (Math.PI - includedAngle) / 2
-                ' The chord angle from AngleBetween is turned by the base angle to the side chosen
-                ' by the bulge sign. The centre is then apothem away from point1 in that
-                ' direction.
-                Dim endAngle As Double = netDxf.Vector2.AngleBetween(point1, point2) + Math.Sign(bulge) * startAngle
+                ' The chord direction angle (point1 to point2) is turned by the base angle to the
+                ' side chosen by the bulge sign. The centre is then apothem away from point1 in
+                ' that direction.
+                Dim endAngle As Double = netDxf.Vector2.Angle(point2 - point1) + Math.Sign(bulge) * startAngle
                 Dim center As New netDxf.Vector2(point1.X + apothem * Math.Cos(endAngle), point1.Y + apothem * Math.Sin(endAngle))
 
                 Dim startUcs As netDxf.Vector2 = point1 - center
