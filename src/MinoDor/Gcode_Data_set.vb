@@ -104,21 +104,21 @@ Public Class Gcode_Data_set
             For Each Match As System.Text.RegularExpressions.Match In matches
 
                 If Match.Value.ToUpper.StartsWith("X") Then
-                    If Double.TryParse(Match.Value.Remove(0, 1), value) Then
+                    If Double.TryParse(Match.Value.Remove(0, 1), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, value) Then
                         If value < MinX Then MinX = value
                         If value > MaxX Then MaxX = value
                     End If
                 End If
 
                 If Match.Value.ToUpper.StartsWith("Y") Then
-                    If Double.TryParse(Match.Value.Remove(0, 1), value) Then
+                    If Double.TryParse(Match.Value.Remove(0, 1), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, value) Then
                         If value < MinY Then MinY = value
                         If value > MaxY Then MaxY = value
                     End If
                 End If
 
                 If Match.Value.ToUpper.StartsWith("Z") Then
-                    If Double.TryParse(Match.Value.Remove(0, 1), value) Then
+                    If Double.TryParse(Match.Value.Remove(0, 1), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, value) Then
                         If value < MinZ Then MinZ = value
                         If value > MaxZ Then MaxZ = value
                     End If
