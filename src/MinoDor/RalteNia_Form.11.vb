@@ -820,7 +820,6 @@ Partial Public Class RalteNia_Form
             Exit Sub
         End If
 
-        numrecptstemp = 0
         Try
             ' PIDs are rebuilt only while idle, so a stop press does not reset the controllers,
             ' and each start begins from freshly reset ones.
@@ -857,6 +856,7 @@ Partial Public Class RalteNia_Form
                             startrecY = UC.GetYpos
                             startangle = speedalpha
                             BreakLine = True
+                            numrecptstemp = 0
 
 
                         End If 'reset new points
@@ -871,8 +871,10 @@ Partial Public Class RalteNia_Form
 
                 btnRunStop.BackColor = Color.LawnGreen
                 btnRunStop.BackgroundImage = CType(My.Resources.ResourceManager.GetObject("joggingman_go"), Image)
-                ViewForm.velocityTestButton.BackColor = Color.LawnGreen
-                ViewForm.velocityTestButton.BackgroundImage = CType(My.Resources.ResourceManager.GetObject("joggingman_go"), Image)
+                If Not ViewForm Is Nothing Then
+                    ViewForm.velocityTestButton.BackColor = Color.LawnGreen
+                    ViewForm.velocityTestButton.BackgroundImage = CType(My.Resources.ResourceManager.GetObject("joggingman_go"), Image)
+                End If
 
                 ' Gains and PID mode are locked while tracking runs and released again in
                 ' StopVelocityControl, so they cannot change under a running loop.
