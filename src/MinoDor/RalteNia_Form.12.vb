@@ -130,11 +130,13 @@ Partial Public Class RalteNia_Form
 
     Private Sub cbRecordDXF_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles cbRecordDXF.CheckedChanged
         Try
+            Dim oldImage As Image = cbRecordDXF.BackgroundImage
             If cbRecordDXF.Checked = True Then
                 cbRecordDXF.BackgroundImage = Image.FromFile(Paths.imagefolder & "DXFSaveON.png")
             Else
                 cbRecordDXF.BackgroundImage = Image.FromFile(Paths.imagefolder & "DXFSaveOff.png")
             End If
+            If oldImage IsNot Nothing Then oldImage.Dispose()
         Catch ex As Exception
 
         End Try
@@ -142,11 +144,13 @@ Partial Public Class RalteNia_Form
 
     Private Sub cbRecordCSV_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles cbRecordCSV.CheckedChanged
         Try
+            Dim oldImage As Image = cbRecordCSV.BackgroundImage
             If cbRecordCSV.Checked = True Then
                 cbRecordCSV.BackgroundImage = Image.FromFile(Paths.imagefolder & "CSVSaveON.png")
             Else
                 cbRecordCSV.BackgroundImage = Image.FromFile(Paths.imagefolder & "CSVSaveOff.png")
             End If
+            If oldImage IsNot Nothing Then oldImage.Dispose()
         Catch ex As Exception
 
         End Try
@@ -379,8 +383,9 @@ Partial Public Class RalteNia_Form
     End Sub
 
     Private Sub btnConfigForm_Click(sender As System.Object, e As System.EventArgs) Handles btnConfigForm.Click
-        Dim CnfgFrmInst As New ConfigForm(PluginMain)
-        CnfgFrmInst.ShowDialog()
+        Using CnfgFrmInst As New ConfigForm(PluginMain)
+            CnfgFrmInst.ShowDialog()
+        End Using
     End Sub
 
 
