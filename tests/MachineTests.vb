@@ -104,6 +104,20 @@ Public Class MachineTests
     End Sub
 
     <Fact>
+    Public Sub GoToWithSafeLiftAndNoReturnEndsAtALowerZTarget()
+        MoveTo(2, 2)
+        Plugin.Ui(Sub()
+                      M.rbGoTo.Checked = True : M.nudGoTOVel.Value = 0
+                      M.cbGoToX.Checked = True : M.cbGoToY.Checked = False : M.cbGoToZ.Checked = True
+                      M.tbGoToX.Text = "4" : M.tbGoTOZ.Text = "-3"
+                      M.cbZSafeLift.Checked = True : M.cbZSafeReturn.Checked = False
+                      M.btnGoTo.PerformClick()
+                  End Sub)
+        Assert.True(Plugin.WaitFor(Function() M.thrMyProc Is Nothing AndAlso At(4, 2) AndAlso Math.Abs(UC.GetZpos() + 3) < 0.001))
+        Plugin.Ui(Sub() M.cbGoToZ.Checked = False)
+    End Sub
+
+    <Fact>
     Public Sub GoToSecondClickStopsTheMove()
         MoveTo(0, 0)
         GoTo_("100", Nothing, 300)

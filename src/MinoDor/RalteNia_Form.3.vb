@@ -490,10 +490,10 @@ Partial Public Class RalteNia_Form
                     RalteNiaMsgBox.Show(Me, "Aborting offset move, UCCNC in reset!")
                 End Using
                 UC.AddStatusmessage("Aborting offset!")
-                FinishMoveThread()
-                Exit Sub
             Catch ex As Exception
             End Try
+            FinishMoveThread()
+            Exit Sub
         End If
 
         UC.GetXpos()
@@ -558,8 +558,10 @@ Partial Public Class RalteNia_Form
         UC.Codesync(gcode)
         If Not WaitForMoveEnd() Then Exit Sub
 
-        ' The final Z move runs when lift and return are both checked, or when both are unchecked.
-        If (cbZSafeLift.Checked AndAlso cbZSafeReturn.Checked) Or (Not cbZSafeLift.Checked AndAlso Not cbZSafeReturn.Checked) Then
+        ' The final Z move runs when lift and return are both checked, when both are unchecked,
+        ' or when a Z target is still below the current height.
+        If (cbZSafeLift.Checked AndAlso cbZSafeReturn.Checked) Or (Not cbZSafeLift.Checked AndAlso Not cbZSafeReturn.Checked) _
+           Or (cbGoToZ.Checked AndAlso targetZ < UC.GetZpos()) Then
             If velocity <> 0 Then
                 If cbGoToZ.Checked Then
                     ' With a non-zero velocity the final Z move is sent as G31 at that feed;
@@ -594,10 +596,10 @@ Partial Public Class RalteNia_Form
                     RalteNiaMsgBox.Show(Me, "Aborting offset move, UCCNC in reset!")
                 End Using
                 UC.AddStatusmessage("Aborting offset!")
-                FinishMoveThread()
-                Exit Sub
             Catch ex As Exception
             End Try
+            FinishMoveThread()
+            Exit Sub
         End If
 
         UC.GetXpos()
@@ -650,7 +652,8 @@ Partial Public Class RalteNia_Form
         UC.Codesync(gcode)
         If Not WaitForMoveEnd() Then Exit Sub
 
-        If (cbZSafeLift.Checked AndAlso cbZSafeReturn.Checked) Or (Not cbZSafeLift.Checked AndAlso Not cbZSafeReturn.Checked) Then
+        If (cbZSafeLift.Checked AndAlso cbZSafeReturn.Checked) Or (Not cbZSafeLift.Checked AndAlso Not cbZSafeReturn.Checked) _
+           Or (cbGoToZ.Checked AndAlso targetZ < UC.GetZpos()) Then
             If velocity <> 0 Then
                 If cbGoToZ.Checked Then
                     gcode = "G31 z" & Globals.fn(targetZ, 4) & " F" & Globals.fn(velocity, 4)
