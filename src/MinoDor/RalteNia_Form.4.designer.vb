@@ -889,11 +889,11 @@ Partial Class RalteNia_Form
         '
         'dlgDXFOpen
         '
-        Me.dlgDXFOpen.FileName = "DXF Files|*.dxf"
+        Me.dlgDXFOpen.Filter = "DXF Files|*.dxf"
         '
         'dlgPerimOpen
         '
-        Me.dlgPerimOpen.FileName = "Perimeter File|*.perim"
+        Me.dlgPerimOpen.Filter = "Perimeter File|*.perim"
         '
         'dlgOutputSave
         '
