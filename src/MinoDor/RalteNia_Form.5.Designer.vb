@@ -114,7 +114,7 @@ Partial Class RalteNia_Form
         Me.lblLoadedDXF.Location = New System.Drawing.Point(340, 61)
         Me.lblLoadedDXF.Name = "lblLoadedDXF"
         Me.lblLoadedDXF.Size = New System.Drawing.Size(71, 13)
-        Me.lblLoadedDXF.TabIndex = CameraStartTimeoutSeconds
+        Me.lblLoadedDXF.TabIndex = 15
         Me.lblLoadedDXF.Text = "Loaded DXF:"
         Me.lblLoadedDXF.TextAlign = System.Drawing.ContentAlignment.TopRight
         '
