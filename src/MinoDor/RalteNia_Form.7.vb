@@ -419,10 +419,11 @@ Partial Public Class RalteNia_Form
             .CurVHigh = trackbar_V.ValueRight
         }
 
+        Dim myFrames As New List(Of Mat)
         SyncLock _autoTuneLock
             ' A second click while frames are still being collected does nothing.
             If _autoTuneFrames IsNot Nothing Then Exit Sub
-            _autoTuneFrames = New List(Of Mat)
+            _autoTuneFrames = myFrames
             _autoTuneSkip = 0
             _autoTuneInput = inp
         End SyncLock
@@ -434,11 +435,16 @@ Partial Public Class RalteNia_Form
         'flicker, then time out so a dead/idle camera can't hang the dialog.
         Dim timeout As New System.Windows.Forms.Timer With {.Interval = 8000}
         ' This fires 8 s after the click even when capture succeeded. By then the frames field is
-        ' Nothing, so CancelAutoTuneCapture does nothing and shows no message.
+        ' Nothing or holds a later capture's list, so this click's capture is not pending and
+        ' nothing is cancelled.
         AddHandler timeout.Tick, Sub()
                                      timeout.Stop()
                                      timeout.Dispose()
-                                     CancelAutoTuneCapture()
+                                     Dim isCurrent As Boolean
+                                     SyncLock _autoTuneLock
+                                         isCurrent = _autoTuneFrames Is myFrames
+                                     End SyncLock
+                                     If isCurrent Then CancelAutoTuneCapture()
                                  End Sub
         timeout.Start()
     End Sub
