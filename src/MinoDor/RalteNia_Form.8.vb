@@ -304,7 +304,7 @@ Partial Public Class RalteNia_Form
         Dim threshold As Integer = -1
         Dim lineCount As Integer = 0
         Dim countAt10 As Integer = 0
-        Dim candidates As Integer() = {10, CameraStartTimeoutSeconds, 20, 30, 40, 60, 80, 120, 160}
+        Dim candidates As Integer() = {10, 15, 20, 30, 40, 60, 80, 120, 160}
         For Each t As Integer In candidates
             Dim lines() As LineSegment2D = CvInvoke.HoughLinesP(edges, inp.Rho, theta, t,
                                                                 r.LineMin, r.LineGap)
