@@ -211,7 +211,7 @@ Public Class TraceDxfTests
     <Fact>
     Public Sub AddLayerIsActiveInBothWindowsAndDeleteTakesItsEntities()
         Fresh()
-        Typing("Add new Layer", "Edges", Sub() Click("btnAddLayer"))
+        Answer("Color", "OK", Sub() Typing("Add new Layer", "Edges", Sub() Click("btnAddLayer")))
         Assert.Equal("Edges", U(Function() M().comboxLayer.Text))
         Assert.Equal("Edges", U(Function() Plugin.Viewer.frmview_comboxLayer.Text))
         Key(Keys.F10)
@@ -249,6 +249,13 @@ Public Class TraceDxfTests
             Assert.Superset(New HashSet(Of String)({"Outline", "Holes"}), New HashSet(Of String)(U(Function() combo.Items.Cast(Of String)())))
         Next
         Assert.Equal(2, U(Function() M().numrecpts))
+        ' Another open that is cancelled, or a file that fails to load, leaves the open drawing as it was.
+        Answer("Open another", "Yes", Sub() Click("btnDXFOpen"))
+        Assert.Equal(2, U(Function() M().numrecpts))
+        Dim bad = TempDxf()
+        IO.File.WriteAllText(bad, "not a drawing")
+        Typing("Open", bad, Sub() Plugin.Ui(Sub() M().loadDXF()))
+        Assert.Single(U(Function() M().dxfdoc.Lines))
         Answer("Close current file", "Yes", Sub() Key(Keys.F8))
         Assert.Equal("", U(Function() M().lblLoadedDXFPath.Text))
         Assert.Equal({"Layer_0"}, U(Function() M().comboxLayer.Items.Cast(Of String)().ToArray()))

@@ -33,7 +33,7 @@ Partial Public Class RalteNia_Form
             End If
 
             Using New Centered_MessageBox(Me)
-                mycolor.ShowDialog()
+                If mycolor.ShowDialog() <> DialogResult.OK Then Exit Sub
             End Using
 
             If mycolor.Color.ToString = "" Then Exit Sub
@@ -204,9 +204,14 @@ Partial Public Class RalteNia_Form
 
                     ' loadDXF adds the entity count of the loaded document to numrecpts. Resetting
                     ' it first makes the count cover only the new document.
+                    Dim previousCount As Integer = numrecpts
+                    Dim previousLoads As Integer = dxfCount
                     numrecpts = 0
 
                     loadDXF()
+
+                    ' nothing was loaded, so the current document keeps its count
+                    If dxfCount = previousLoads Then numrecpts = previousCount
 
                 End If
 
@@ -393,28 +398,35 @@ Partial Public Class RalteNia_Form
 
                             dxfRead.Open()
                             dxfRead.Read()
-                            dxfRead.Close()
 
                         Catch ex As Exception
                             RalteNiaMsgBox.Show(Me, "Error lading DXF: " & ex.Message)
+                        Finally
+                            dxfRead.Close()
                         End Try
 
                         'get version name, store as string
                         Dim dxf_version As String = dxfRead.Version.ToString
 
-                        dxfdoc = Nothing
-
                         ' create new document to load data into
-                        dxfdoc = New DxfDocument
+                        Dim loadedDoc As New DxfDocument
 
                         Try
 
                             'Load the dxf document with Filepath Dialog
-                            dxfdoc.Load(readPath)
+                            loadedDoc.Load(readPath)
 
                         Catch ex As Exception
                             RalteNiaMsgBox.Show(Me, "Error loading this DXF file! :  " & ex.Message)
+                            Try
+                                If readPath <> dlgDXFOpen.FileName Then IO.File.Delete(readPath)
+                            Catch
+                            End Try
+                            Exit Sub
                         End Try
+
+                        dxfdoc = Nothing
+                        dxfdoc = loadedDoc
 
                         ' A different path means the repaired temporary copy was read. The
                         ' original file on disk is unchanged.
@@ -467,7 +479,6 @@ Partial Public Class RalteNia_Form
 
                         End Try
 
-                        lblDXFinfo.Text = "Opened " & numrecpts & " line elements!"
                         dxfCount = CShort(dxfCount + 1)
 
                         ' For example, numrecpts 0 and a file with 10 lines and 2 circles gives
@@ -535,6 +546,7 @@ Partial Public Class RalteNia_Form
                         End Try
 
                         numrecpts = newLines
+                        lblDXFinfo.Text = "Opened " & numrecpts & " line elements!"
                         ' Leaving dxfIsOpen True makes the next openDXF ask before loading again,
                         ' but only when numrecpts is above zero.
                         dxfIsOpen = True
