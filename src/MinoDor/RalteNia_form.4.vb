@@ -12,6 +12,11 @@ Partial Public Class RalteNia_Form
 
     Sub offsetButtonEnable()
 
+        If Me.InvokeRequired Then
+            Me.Invoke(New System.Windows.Forms.MethodInvoker(AddressOf offsetButtonEnable))
+            Return
+        End If
+
         ' Camera side allows only the move to spindle, spindle side allows only the move to
         ' camera, and an unknown side allows both.
         If CurOffset = Offset.Camera Then
@@ -576,6 +581,8 @@ Partial Public Class RalteNia_Form
             RecordPoint()
             lastX = nowX
             lastY = nowY
+            BreakLine = False
+            btnDXFJoinBreak.Text = "Line will Join {F11}"
         End If
 
         If cbAutostop.Checked Then
@@ -615,8 +622,6 @@ Partial Public Class RalteNia_Form
             End If
 
         End If
-        BreakLine = False
-        btnDXFJoinBreak.Text = "Line will Join {F11}"
         If lblTimeTickInfo.Visible = True Then
             lblTimeTickInfo.Text = "Info: CurX=" & fn2(nowX) & ", CurY=" & fn2(nowY) & ", Act. Step Dist=" & fn2(newdist) & ", startX= " & fn2(startrecX) & ", startY= " & fn2(startrecY) & ", Dist from start= " & fn2(stopDist) & ", DeltaAng= " & fn2(angoffest) & ", numrecpttemp=" & numrecptstemp
         End If
