@@ -154,7 +154,7 @@ Namespace MinoDor
                             maxBottom = Math.Max(maxBottom, child.Bottom + child.Margin.Bottom)
                         End If
                     Next
-                    w = Math.Max(w, maxRight + c.Padding.Horizontal)
+                    w = Math.Max(w, maxRight + c.Padding.Right)
                     ' The children's bounds already include the top padding, so only the bottom
                     ' padding is added.
                     h += maxBottom + c.Padding.Bottom
