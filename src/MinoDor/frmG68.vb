@@ -154,6 +154,7 @@ Public Class frmG68
     Private Sub btnDelPt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
         Handles btnRestart.Click
         Try
+            btnSetG68.Enabled = False
             curStep = 1
             Call doNextStep()
         Catch ex As Exception
