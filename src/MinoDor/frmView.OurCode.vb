@@ -113,6 +113,7 @@ Partial Public Class frmViewer
         'release selection on closed.
         AddHandler menu.Closed, Sub(s, e)
                                     mSelection.ReleaseSelection()
+                                    BeginInvoke(New MethodInvoker(Sub() menu.Dispose()))
                                 End Sub
 
         ' The coordinates are in GL_Monitor's client space, because the menu is shown relative to
@@ -449,7 +450,7 @@ Partial Public Class frmViewer
         ' was found before it is still merged below.
         Try
             ' Only arc centres are taken into these bounds.
-            For Each Arc In Me.MainForm.dxfdoc.Arcs
+            For Each Arc In dxfdoc.Arcs
                 If Arc.Center.X < xMin Then xMin = Arc.Center.X
                 If Arc.Center.Y < yMin Then yMin = Arc.Center.Y
                 If Arc.Center.Z < zMin Then zMin = Arc.Center.Z
@@ -458,7 +459,7 @@ Partial Public Class frmViewer
                 If Arc.Center.Z > zMax Then zMax = Arc.Center.Z
             Next
 
-            For Each line In Me.MainForm.dxfdoc.Lines
+            For Each line In dxfdoc.Lines
                 If line.StartPoint.X < xMin Then xMin = line.StartPoint.X
                 If line.StartPoint.Y < yMin Then yMin = line.StartPoint.Y
                 If line.StartPoint.Z < zMin Then zMin = line.StartPoint.Z
@@ -476,7 +477,7 @@ Partial Public Class frmViewer
             ' A LightWeightPolyline is converted so that one Polyline path handles both kinds. Any
             ' other polyline type fails the cast and is skipped by the inner Catch, leaving the
             ' rest of the loop running.
-            For Each bluepline In Me.MainForm.dxfdoc.Polylines
+            For Each bluepline In dxfdoc.Polylines
 
                 Try
                     Dim polyline As netDxf.Entities.Polyline
