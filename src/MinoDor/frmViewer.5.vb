@@ -109,10 +109,11 @@ Partial Public Class frmViewer
             Exit Sub
         End If
         Dim cd As New ColorDialog
+        Dim cdResult As DialogResult
         Using centerbox = New Centered_MessageBox(Me)
-            Call cd.ShowDialog()
+            cdResult = cd.ShowDialog()
         End Using
-        If cd.Color.ToString <> "" Then
+        If cdResult = DialogResult.OK Then
             Dim aciC = New netDxf.AciColor(cd.Color.R, cd.Color.G, cd.Color.B)
             Try
                 Dim lay1 = New netDxf.Tables.Layer(LayerName)
@@ -129,6 +130,7 @@ Partial Public Class frmViewer
                 Call reloadEntityList(MainForm.dxfdoc)
                 RefreshLayers()
             Catch ex As Exception
+                RalteNiaMsgBox.Show("Could not add layer """ & LayerName & """: " & ex.Message)
             End Try
             Try
                 ' The new layer is expected to be the last row. The Try covers a combo box with
