@@ -346,7 +346,7 @@ Partial Public Class frmViewer
                 Exit Sub
             End If
         Catch ex As Exception
-
+            RalteNiaMsgBox.Show(Me, "Error loading settings from XML file: " & ex.ToString())
         End Try
     End Sub
 
@@ -469,6 +469,7 @@ Partial Public Class frmViewer
             MainForm = PluginMain.MyForm
         Else
             RalteNiaMsgBox.Show("error getting mainform")
+            Return
         End If
         If MainForm.dxfdoc IsNot Nothing Then
             dxfdoc = MainForm.dxfdoc
