@@ -114,12 +114,12 @@ Partial Public Class frmViewer
 
             dlgSaveFile.DefaultExt = ".dxf"
             Using New Centered_MessageBox(Me)
-                dlgSaveFile.ShowDialog()
+                If dlgSaveFile.ShowDialog() <> Windows.Forms.DialogResult.OK Then Return
             End Using
 
             Dim dxfpath As String = dlgSaveFile.FileName
 
-            ' A cancelled dialog leaves FileName empty, which reports an error and saves nothing.
+            ' A cancelled dialog saves nothing. An empty FileName reports an error and saves nothing.
             If (dxfpath <> "") Then
 
                 MainForm.dxfdoc.Save(dxfpath, netDxf.Header.DxfVersion.AutoCad2004)
@@ -510,6 +510,7 @@ Partial Public Class frmViewer
                     ' does not reload again.
                     If Not LockDGV Then
                         LockDGV = True
+                        Try
 
                         '--- get the name just entered
                         Dim mLayerName = Convert.ToString(dgvLayers.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
@@ -534,7 +535,9 @@ Partial Public Class frmViewer
                         '--- Display all the layers, entities list
                         reloadLayerList(MainForm.dxfdoc)
                         dgvLayers.ResumeLayout()
-                        LockDGV = False
+                        Finally
+                            LockDGV = False
+                        End Try
                     End If
                     ' e.RowIndex is reused after the reload, so the reload must keep the edited
                     ' row at the same index.
@@ -783,10 +786,10 @@ Partial Public Class frmViewer
                     Layers_EntCount = LayerEntityCount(MainForm.dxfdoc, Layer_name)
                     '--- Add the Entity count on the dgvLayers - retrieve using the LayerEntityCount function.
                     dgvLayers.Rows.Item(i).Cells(2).Value = Layers_EntCount
+                    ''--- de-select count column
+                    dgvLayers.Rows(i).Cells(1).Selected = False
                 End If
             Next
-            ''--- de-select count column
-            dgvLayers.Rows(i).Cells(1).Selected = False
         Catch ex As Exception
         End Try
 
