@@ -781,6 +781,7 @@ Partial Class frmViewer
         '
         'nudPerimLineThk
         '
+        Me.nudPerimLineThk.DecimalPlaces = 1
         Me.nudPerimLineThk.Increment = New Decimal(New Integer() {1, 0, 0, 65536})
         Me.nudPerimLineThk.Location = New System.Drawing.Point(141, 66)
         Me.nudPerimLineThk.Margin = New System.Windows.Forms.Padding(2)
@@ -1482,6 +1483,7 @@ Partial Class frmViewer
         '
         'nudLineWt
         '
+        Me.nudLineWt.DecimalPlaces = 1
         Me.nudLineWt.Increment = New Decimal(New Integer() {1, 0, 0, 65536})
         Me.nudLineWt.Location = New System.Drawing.Point(110, 18)
         Me.nudLineWt.Margin = New System.Windows.Forms.Padding(2)
