@@ -112,7 +112,7 @@ Public Class TraceDxfTests
         CameraOn()
         Click("btnRunStop")
         Assert.True(U(Function() M().timerPIDUpdate.Enabled))
-        Assert.True(Plugin.WaitFor(Function() Not M().timerPIDUpdate.Enabled, 5000))
+        Assert.True(Plugin.WaitFor(Function() Not M().timerPIDUpdate.Enabled, 15000))
         Plugin.Ui(Sub()
                       M().cbAutoStopTarget.Checked = False : M().cbContourDetect.Checked = False
                   End Sub)

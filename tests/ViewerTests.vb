@@ -219,6 +219,7 @@ Public Class ViewerTests
         Dim seen = Plugin.SeenDuring(Sub() Plugin.UiPost(Sub() GL.GetType().GetMethod("OnDragDrop", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(GL, {e})))
         Assert.Contains(seen, Function(s) s.Contains("Loaded STL"))
         Assert.Equal(1, frmViewer.modelVAOList.Count)
+        Plugin.WaitFor(Function() Not Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Modal)) ' the drop goes on once "Loaded STL" is closed
         Assert.Equal(80.0, CDbl(F(Of CraftyViewer.Mouse_Orbit.Orbiter)("orb").scaleVal), 3) ' 400 / (4 - -1)
         Threading.Thread.Sleep(300)
         Assert.False(Plugin.Ui(Function() V.ToolStripStatusError.Text).StartsWith("DrawItems error"))
