@@ -274,7 +274,7 @@ Partial Class RalteNia_Form
     Me.errorYLabel.AutoSize = True
     Me.errorYLabel.Location = New System.Drawing.Point(10, 34)
     Me.errorYLabel.Name = "errorYLabel"
-    Me.errorYLabel.Size = New System.Drawing.Size(SearchCannyLow, 19)
+    Me.errorYLabel.Size = New System.Drawing.Size(50, 19)
     Me.errorYLabel.TabIndex = 2
     Me.errorYLabel.Text = "Yerror:"
     '
@@ -491,7 +491,7 @@ Partial Class RalteNia_Form
     Me.cbJogEnab.Location = New System.Drawing.Point(80, -1)
     Me.cbJogEnab.Margin = New System.Windows.Forms.Padding(2)
     Me.cbJogEnab.Name = "cbJogEnab"
-    Me.cbJogEnab.Size = New System.Drawing.Size(SearchCannyHigh, 24)
+    Me.cbJogEnab.Size = New System.Drawing.Size(100, 24)
     Me.cbJogEnab.TabIndex = 0
     Me.cbJogEnab.TabStop = False
     Me.cbJogEnab.Text = "Enable Jog"
@@ -1117,7 +1117,7 @@ Partial Class RalteNia_Form
     Me.rb_Canny.Location = New System.Drawing.Point(2, 48)
     Me.rb_Canny.Margin = New System.Windows.Forms.Padding(2)
     Me.rb_Canny.Name = "rb_Canny"
-    Me.rb_Canny.Size = New System.Drawing.Size(SearchCannyHigh, 19)
+    Me.rb_Canny.Size = New System.Drawing.Size(100, 19)
     Me.rb_Canny.TabIndex = 2
     Me.rb_Canny.Text = "Edges (Canny)"
     Me.rb_Canny.UseVisualStyleBackColor = True

@@ -245,7 +245,7 @@ Partial Class RalteNia_Form
         Me.lblUser.Location = New System.Drawing.Point(19, 18)
         Me.lblUser.Margin = New System.Windows.Forms.Padding(2, 0, 2, 0)
         Me.lblUser.Name = "lblUser"
-        Me.lblUser.Size = New System.Drawing.Size(77, CameraStartTimeoutSeconds)
+        Me.lblUser.Size = New System.Drawing.Size(77, 15)
         Me.lblUser.TabIndex = 0
         Me.lblUser.Text = "Licensed To:"
         '
@@ -255,7 +255,7 @@ Partial Class RalteNia_Form
         Me.lblSerialNum.Location = New System.Drawing.Point(19, 37)
         Me.lblSerialNum.Margin = New System.Windows.Forms.Padding(2, 0, 2, 0)
         Me.lblSerialNum.Name = "lblSerialNum"
-        Me.lblSerialNum.Size = New System.Drawing.Size(90, CameraStartTimeoutSeconds)
+        Me.lblSerialNum.Size = New System.Drawing.Size(90, 15)
         Me.lblSerialNum.TabIndex = 1
         Me.lblSerialNum.Text = "Serial Number:"
         '
@@ -283,7 +283,7 @@ Partial Class RalteNia_Form
         Me.lnkCopyToClipboard.Location = New System.Drawing.Point(86, 49)
         Me.lnkCopyToClipboard.Margin = New System.Windows.Forms.Padding(2, 0, 2, 0)
         Me.lnkCopyToClipboard.Name = "lnkCopyToClipboard"
-        Me.lnkCopyToClipboard.Size = New System.Drawing.Size(107, CameraStartTimeoutSeconds)
+        Me.lnkCopyToClipboard.Size = New System.Drawing.Size(107, 15)
         Me.lnkCopyToClipboard.TabIndex = 2
         Me.lnkCopyToClipboard.TabStop = True
         Me.lnkCopyToClipboard.Text = "Copy To Clipboard"
@@ -326,7 +326,7 @@ Partial Class RalteNia_Form
         Me.lnkRequestLicense.Location = New System.Drawing.Point(210, 49)
         Me.lnkRequestLicense.Margin = New System.Windows.Forms.Padding(2, 0, 2, 0)
         Me.lnkRequestLicense.Name = "lnkRequestLicense"
-        Me.lnkRequestLicense.Size = New System.Drawing.Size(144, CameraStartTimeoutSeconds)
+        Me.lnkRequestLicense.Size = New System.Drawing.Size(144, 15)
         Me.lnkRequestLicense.TabIndex = 3
         Me.lnkRequestLicense.TabStop = True
         Me.lnkRequestLicense.Text = "Request license by email"
@@ -337,7 +337,7 @@ Partial Class RalteNia_Form
         Me.lblPasskey.Location = New System.Drawing.Point(6, 105)
         Me.lblPasskey.Margin = New System.Windows.Forms.Padding(2, 0, 2, 0)
         Me.lblPasskey.Name = "lblPasskey"
-        Me.lblPasskey.Size = New System.Drawing.Size(52, CameraStartTimeoutSeconds)
+        Me.lblPasskey.Size = New System.Drawing.Size(52, 15)
         Me.lblPasskey.TabIndex = 4
         Me.lblPasskey.Text = "Passkey"
         '
@@ -354,7 +354,7 @@ Partial Class RalteNia_Form
         Me.lblLicensedTo.AutoSize = True
         Me.lblLicensedTo.Location = New System.Drawing.Point(6, 24)
         Me.lblLicensedTo.Name = "lblLicensedTo"
-        Me.lblLicensedTo.Size = New System.Drawing.Size(70, CameraStartTimeoutSeconds)
+        Me.lblLicensedTo.Size = New System.Drawing.Size(70, 15)
         Me.lblLicensedTo.TabIndex = 0
         Me.lblLicensedTo.Text = "SN_Lic. To:"
         '
@@ -501,7 +501,7 @@ Partial Class RalteNia_Form
         '
         Me.cbIntersections.AutoSize = True
         Me.cbIntersections.Font = New System.Drawing.Font("Segoe UI", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.cbIntersections.Location = New System.Drawing.Point(22, SearchCannyLow)
+        Me.cbIntersections.Location = New System.Drawing.Point(22, 50)
         Me.cbIntersections.Margin = New System.Windows.Forms.Padding(2)
         Me.cbIntersections.Name = "cbIntersections"
         Me.cbIntersections.Size = New System.Drawing.Size(92, 17)
@@ -528,7 +528,7 @@ Partial Class RalteNia_Form
         Me.SampleDIst_NumericUpDown.DecimalPlaces = 3
         Me.SampleDIst_NumericUpDown.Font = New System.Drawing.Font("Segoe UI", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.SampleDIst_NumericUpDown.Increment = New Decimal(New Integer() {5, 0, 0, 196608})
-        Me.SampleDIst_NumericUpDown.Location = New System.Drawing.Point(SearchCannyHigh, 21)
+        Me.SampleDIst_NumericUpDown.Location = New System.Drawing.Point(100, 21)
         Me.SampleDIst_NumericUpDown.Margin = New System.Windows.Forms.Padding(2)
         Me.SampleDIst_NumericUpDown.Maximum = New Decimal(New Integer() {250, 0, 0, 0})
         Me.SampleDIst_NumericUpDown.Minimum = New Decimal(New Integer() {1, 0, 0, 262144})
@@ -644,7 +644,7 @@ Partial Class RalteNia_Form
         Me.btnEStop.BackgroundImage = CType(resources.GetObject("btnEStop.BackgroundImage"), System.Drawing.Image)
         Me.btnEStop.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
         Me.btnEStop.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.btnEStop.Location = New System.Drawing.Point(635, CameraStartTimeoutSeconds)
+        Me.btnEStop.Location = New System.Drawing.Point(635, 15)
         Me.btnEStop.Name = "btnEStop"
         Me.btnEStop.Size = New System.Drawing.Size(90, 90)
         Me.btnEStop.TabIndex = 2
@@ -913,7 +913,7 @@ Partial Class RalteNia_Form
         'timerUpdateScreen
         '
         Me.timerUpdateScreen.Enabled = True
-        Me.timerUpdateScreen.Interval = SearchCannyLow
+        Me.timerUpdateScreen.Interval = 50
         '
         'pnlTopStatus
         '

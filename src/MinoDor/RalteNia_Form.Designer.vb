@@ -833,7 +833,7 @@ Partial Class RalteNia_Form
         '
         Me.cbZreturn.AutoSize = True
         Me.cbZreturn.Font = New System.Drawing.Font("Segoe UI", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.cbZreturn.Location = New System.Drawing.Point(CameraStartTimeoutSeconds, 119)
+        Me.cbZreturn.Location = New System.Drawing.Point(15, 119)
         Me.cbZreturn.Margin = New System.Windows.Forms.Padding(2)
         Me.cbZreturn.Name = "cbZreturn"
         Me.cbZreturn.Size = New System.Drawing.Size(128, 22)

@@ -81,7 +81,7 @@ Partial Class RalteNia_Form
         Me.lblHue.Font = New System.Drawing.Font("Segoe UI Semibold", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblHue.Location = New System.Drawing.Point(6, 24)
         Me.lblHue.Name = "lblHue"
-        Me.lblHue.Size = New System.Drawing.Size(CameraStartTimeoutSeconds, 13)
+        Me.lblHue.Size = New System.Drawing.Size(15, 13)
         Me.lblHue.TabIndex = 0
         Me.lblHue.Text = "H"
         '        '
@@ -309,7 +309,7 @@ Partial Class RalteNia_Form
         Me.lblCoLinearThreshold.Location = New System.Drawing.Point(178, 74)
         Me.lblCoLinearThreshold.Name = "lblCoLinearThreshold"
         Me.lblCoLinearThreshold.Size = New System.Drawing.Size(62, 13)
-        Me.lblCoLinearThreshold.TabIndex = CameraStartTimeoutSeconds
+        Me.lblCoLinearThreshold.TabIndex = 15
         Me.lblCoLinearThreshold.Text = "CoLinThres"
         '        '
         '        'nudLineGap
@@ -349,7 +349,7 @@ Partial Class RalteNia_Form
         '        '        '
         Me.lblHoughTheta.AutoSize = True
         Me.lblHoughTheta.Font = New System.Drawing.Font("Segoe UI Semibold", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lblHoughTheta.Location = New System.Drawing.Point(307, SearchCannyLow)
+        Me.lblHoughTheta.Location = New System.Drawing.Point(307, 50)
         Me.lblHoughTheta.Name = "lblHoughTheta"
         Me.lblHoughTheta.Size = New System.Drawing.Size(44, 13)
         Me.lblHoughTheta.TabIndex = 11
@@ -598,7 +598,7 @@ Partial Class RalteNia_Form
         '
         Me.rbPIDcenter.AutoSize = True
         Me.rbPIDcenter.Font = New System.Drawing.Font("Segoe UI Semibold", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.rbPIDcenter.Location = New System.Drawing.Point(10, SearchCannyLow)
+        Me.rbPIDcenter.Location = New System.Drawing.Point(10, 50)
         Me.rbPIDcenter.Margin = New System.Windows.Forms.Padding(2)
         Me.rbPIDcenter.Name = "rbPIDcenter"
         Me.rbPIDcenter.Size = New System.Drawing.Size(159, 23)
@@ -616,7 +616,7 @@ Partial Class RalteNia_Form
         Me.nudKD.Maximum = New Decimal(New Integer() {10, 0, 0, 0})
         Me.nudKD.Name = "nudKD"
         Me.nudKD.Size = New System.Drawing.Size(59, 26)
-        Me.nudKD.TabIndex = CameraStartTimeoutSeconds
+        Me.nudKD.TabIndex = 15
         Me.nudKD.TabStop = False
         '
         'nudCenterPctLim
@@ -624,7 +624,7 @@ Partial Class RalteNia_Form
         Me.nudCenterPctLim.Font = New System.Drawing.Font("Segoe UI Semibold", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.nudCenterPctLim.Location = New System.Drawing.Point(348, 129)
         Me.nudCenterPctLim.Margin = New System.Windows.Forms.Padding(2)
-        Me.nudCenterPctLim.Maximum = New Decimal(New Integer() {SearchCannyLow, 0, 0, 0})
+        Me.nudCenterPctLim.Maximum = New Decimal(New Integer() {50, 0, 0, 0})
         Me.nudCenterPctLim.Name = "nudCenterPctLim"
         Me.nudCenterPctLim.Size = New System.Drawing.Size(59, 26)
         Me.nudCenterPctLim.TabIndex = 21
@@ -716,7 +716,7 @@ Partial Class RalteNia_Form
         Me.nudVelUpdateRate.Size = New System.Drawing.Size(56, 26)
         Me.nudVelUpdateRate.TabIndex = 19
         Me.nudVelUpdateRate.TabStop = False
-        Me.nudVelUpdateRate.Value = New Decimal(New Integer() {SearchCannyHigh, 0, 0, 0})
+        Me.nudVelUpdateRate.Value = New Decimal(New Integer() {100, 0, 0, 0})
         '
         'nudKPcent
         '
@@ -1021,9 +1021,9 @@ Partial Class RalteNia_Form
         '  
         Me.lblCrosshairColor.AutoSize = True
         Me.lblCrosshairColor.Font = New System.Drawing.Font("Segoe UI Semibold", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lblCrosshairColor.Location = New System.Drawing.Point(63, SearchCannyHigh)
+        Me.lblCrosshairColor.Location = New System.Drawing.Point(63, 100)
         Me.lblCrosshairColor.Name = "lblCrosshairColor"
-        Me.lblCrosshairColor.Size = New System.Drawing.Size(SearchCannyHigh, 17)
+        Me.lblCrosshairColor.Size = New System.Drawing.Size(100, 17)
         Me.lblCrosshairColor.TabIndex = 5
         Me.lblCrosshairColor.Text = "Crosshair Color"
         '  
@@ -1087,7 +1087,7 @@ Partial Class RalteNia_Form
         '  
         Me.cbCrosshairs.AutoSize = True
         Me.cbCrosshairs.Font = New System.Drawing.Font("Segoe UI Semibold", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.cbCrosshairs.Location = New System.Drawing.Point(CameraStartTimeoutSeconds, 72)
+        Me.cbCrosshairs.Location = New System.Drawing.Point(15, 72)
         Me.cbCrosshairs.Name = "cbCrosshairs"
         Me.cbCrosshairs.Size = New System.Drawing.Size(165, 21)
         Me.cbCrosshairs.TabIndex = 3
@@ -1098,7 +1098,7 @@ Partial Class RalteNia_Form
         '  
         Me.cbOverlayDRO.AutoSize = True
         Me.cbOverlayDRO.Font = New System.Drawing.Font("Segoe UI Semibold", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.cbOverlayDRO.Location = New System.Drawing.Point(CameraStartTimeoutSeconds, 20)
+        Me.cbOverlayDRO.Location = New System.Drawing.Point(15, 20)
         Me.cbOverlayDRO.Name = "cbOverlayDRO"
         Me.cbOverlayDRO.Size = New System.Drawing.Size(178, 21)
         Me.cbOverlayDRO.TabIndex = 0
