@@ -482,12 +482,12 @@ Partial Public Class RalteNia_Form
             'Take every 2nd frame until 3 frames have been collected
             _autoTuneSkip += 1
             ' Only every second call stores a frame, so three frames take six calls.
-            If _autoTuneSkip < 2 Then Exit Sub
+            If _autoTuneSkip < AutoTuneFrameGap Then Exit Sub
             _autoTuneSkip = 0
             ' The clone gives the list a frame that later changes to _frame can't touch. Each
             ' clone belongs to the list until handed on, then to RunAutoTune, which disposes it.
             _autoTuneFrames.Add(_frame.Clone())
-            If _autoTuneFrames.Count < 3 Then Exit Sub
+            If _autoTuneFrames.Count < AutoTuneFrameCount Then Exit Sub
             Sample = _autoTuneFrames
             ' Setting the field to Nothing inside the lock hands the frames to the worker.
             ' CancelAutoTuneCapture then finds Nothing and can't dispose frames the worker is
