@@ -126,10 +126,10 @@ Public Class CircleForm
         Dim movex As Double = UC.GetXpos - CenterPt.X
         Dim movey As Double = UC.GetYpos - CenterPt.Y
 
-        UC.Setfield(True, movex, 2897)
-        UC.Validatefield(True, 2897)
-        UC.Setfield(True, movey, 2898)
-        UC.Validatefield(True, 2898)
+        UC.Setfield(True, movex, DRO_X_POS)
+        UC.Validatefield(True, DRO_X_POS)
+        UC.Setfield(True, movey, DRO_Y_POS)
+        UC.Validatefield(True, DRO_Y_POS)
         ' After the fields are set the center is the new origin, so a later move to center goes to
         ' 0,0.
         CenterPt.X = 0

@@ -459,32 +459,32 @@ Partial Public Class RalteNia_Form
 
     Private Sub btnXZero_Click(sender As System.Object, e As System.EventArgs) Handles btnXZero.Click
         If Not EnsureOffsetChosen() Then Exit Sub
-        UC.Setfield(True, 0.0, 2897)
-        UC.Validatefield(True, 2897)
+        UC.Setfield(True, 0.0, DRO_X_POS)
+        UC.Validatefield(True, DRO_X_POS)
     End Sub
 
     Private Sub btnYZero_Click(sender As System.Object, e As System.EventArgs) Handles btnYZero.Click
         If Not EnsureOffsetChosen() Then Exit Sub
-        UC.Setfield(True, 0.0, 2898)
-        UC.Validatefield(True, 2898)
+        UC.Setfield(True, 0.0, DRO_Y_POS)
+        UC.Validatefield(True, DRO_Y_POS)
     End Sub
 
     Private Sub btnZZero_Click(sender As System.Object, e As System.EventArgs) Handles btnZZero.Click
         If Not EnsureOffsetChosen() Then Exit Sub
-        UC.Setfield(True, 0.0, 2899)
-        UC.Validatefield(True, 2899)
+        UC.Setfield(True, 0.0, DRO_Z_POS)
+        UC.Validatefield(True, DRO_Z_POS)
     End Sub
 
     Private Sub LabelXAxis_Click(sender As System.Object, e As System.EventArgs) Handles LabelXAxis.Click
-        SetAxisValue("X", 2897)
+        SetAxisValue("X", DRO_X_POS)
     End Sub
 
     Private Sub LabelYAxis_Click(sender As System.Object, e As System.EventArgs) Handles LabelYAxis.Click
-        SetAxisValue("Y", 2898)
+        SetAxisValue("Y", DRO_Y_POS)
     End Sub
 
     Private Sub LabelZAxis_Click(sender As System.Object, e As System.EventArgs) Handles LabelZAxis.Click
-        SetAxisValue("Z", 2899)
+        SetAxisValue("Z", DRO_Z_POS)
     End Sub
 
     ''' <summary>

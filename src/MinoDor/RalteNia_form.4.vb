@@ -220,11 +220,11 @@ Partial Public Class RalteNia_Form
 
         If cbOffsetDROonMove.Checked Then
             ' Writes the pre-move X/Y, captured before the move, into fields 2897 and 2898.
-            UC.setfield(True, spindleX, 2897)
-            UC.validatefield(True, 2897)
+            UC.setfield(True, spindleX, DRO_X_POS)
+            UC.validatefield(True, DRO_X_POS)
 
-            UC.setfield(True, spindleY, 2898)
-            UC.validatefield(True, 2898)
+            UC.setfield(True, spindleY, DRO_Y_POS)
+            UC.validatefield(True, DRO_Y_POS)
         End If
 
 
@@ -301,11 +301,11 @@ Partial Public Class RalteNia_Form
         offsetButtonEnable()
 
         If cbOffsetDROonMove.Checked Then
-            UC.setfield(True, spindleX, 2897)
-            UC.validatefield(True, 2897)
+            UC.setfield(True, spindleX, DRO_X_POS)
+            UC.validatefield(True, DRO_X_POS)
 
-            UC.setfield(True, spindleY, 2898)
-            UC.validatefield(True, 2898)
+            UC.setfield(True, spindleY, DRO_Y_POS)
+            UC.validatefield(True, DRO_Y_POS)
         End If
 
 
