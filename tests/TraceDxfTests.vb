@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports netDxf
 Imports Xunit
 
-''' <summary>Tracing, recording, layers and DXF files from the main window (jobs.md 7-10).</summary>
+''' <summary>Tracing, recording, layers and DXF files from the main window.</summary>
 Public Class TraceDxfTests
     Private Const All As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic
     Private Shared ReadOnly T As Type = GetType(MinoDor.RalteNia_Form)
