@@ -119,7 +119,7 @@ Partial Public Class RalteNia_Form
         SettingsFiles.LogEvent("camera: " & text)
     End Sub
 
-    Private Sub startbuttontest_Click(sender As Object, e As EventArgs) Handles btnStartCamera.Click
+    Private Sub btnStartCamera_Click(sender As Object, e As EventArgs) Handles btnStartCamera.Click
         ' This ignores presses while a start is pending or capture is running.
         If mCameraStarting OrElse _captureInProgress Then Return
         If cbCamIndex.Text = "NoCamFound" Then
@@ -226,7 +226,7 @@ Partial Public Class RalteNia_Form
 
     End Function 'Function that starts video capture thread
 
-    Private Sub stopbuttontest_Click(sender As Object, e As EventArgs) Handles btnStopCamera.Click
+    Private Sub btnStopCamera_Click(sender As Object, e As EventArgs) Handles btnStopCamera.Click
         Try
             If _captureInProgress Then
                 _capture.Stop()

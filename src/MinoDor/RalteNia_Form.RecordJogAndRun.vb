@@ -800,7 +800,7 @@ Partial Public Class RalteNia_Form
     ''' The same button starts and stops tracking. Starting needs no fault, a usable DXF layer and a
     ''' running camera; otherwise it ends with a message.
     ''' </summary>
-    Friend Sub velocityTestButton_Click_1(sender As System.Object, e As System.EventArgs) Handles btnRunStop.Click
+    Friend Sub btnRunStop_Click(sender As System.Object, e As System.EventArgs) Handles btnRunStop.Click
 
         If FaultCheck() Then
             Exit Sub

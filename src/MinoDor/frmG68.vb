@@ -151,7 +151,7 @@ Public Class frmG68
     End Sub
 
 
-    Private Sub btnDelPt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+    Private Sub btnRestart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
         Handles btnRestart.Click
         Try
             btnSetG68.Enabled = False

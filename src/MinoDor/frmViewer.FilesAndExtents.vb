@@ -389,7 +389,7 @@ Partial Public Class frmViewer
     End Sub
 
     Private Sub velocityTestButton_Click(sender As Object, e As EventArgs) Handles velocityTestButton.Click
-        MainForm.velocityTestButton_Click_1(sender, e)
+        MainForm.btnRunStop_Click(sender, e)
     End Sub
 
     Private Sub ClostItemsClearViewToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ClostItemsClearViewToolStripMenuItem.Click
