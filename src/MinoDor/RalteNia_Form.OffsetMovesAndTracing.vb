@@ -13,7 +13,7 @@ Partial Public Class RalteNia_Form
     Sub offsetButtonEnable()
 
         If Me.InvokeRequired Then
-            Me.Invoke(New System.Windows.Forms.MethodInvoker(AddressOf offsetButtonEnable))
+            Me.Invoke(New MethodInvoker(AddressOf offsetButtonEnable))
             Return
         End If
 

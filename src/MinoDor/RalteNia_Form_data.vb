@@ -425,7 +425,6 @@ Partial Public Class RalteNia_Form
                             Exit Sub
                         End Try
 
-                        dxfdoc = Nothing
                         dxfdoc = loadedDoc
 
                         ' A different path means the repaired temporary copy was read. The
