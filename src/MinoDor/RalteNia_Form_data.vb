@@ -36,8 +36,6 @@ Partial Public Class RalteNia_Form
                 If mycolor.ShowDialog() <> DialogResult.OK Then Exit Sub
             End Using
 
-            If mycolor.Color.ToString = "" Then Exit Sub
-
         Catch ex As Exception
 
         End Try
