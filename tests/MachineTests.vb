@@ -231,6 +231,11 @@ Public Class MachineTests
         Assert.Equal("X: 3.0000 Y: 4.0000 R: 5.0000", Plugin.Ui(Function() f.lblCenter.Text & " " & f.lblCurRad.Text))
         Click(f.btnMoveCntr)
         Assert.True(Plugin.WaitFor(Function() At(3, 4)))
+        Click(f.btnDelPt)
+        MoveTo(13, -1) ' on the line through the first two points: no circle fits
+        Click(f.btnSample)
+        Assert.Equal("N/A", Plugin.Ui(Function() f.lblCenter.Text))
+        Assert.False(Plugin.Ui(Function() f.btnSaveCircle.Enabled OrElse f.btnMoveCntr.Enabled))
         Plugin.Ui(Sub() f.Close())
     End Sub
 

@@ -182,6 +182,11 @@ Public Class TraceDxfTests
         Click("btnDXFSave") ' saved again to the same file
         Dim csv = IO.File.ReadAllLines(Path.ChangeExtension(file, ".csv"))
         Assert.Equal({1, 2}, {csv.Count(Function(l) l.StartsWith("Measurement")), csv.Count(Function(l) l.StartsWith("Manual Recorded Pt."))})
+        MoveTo(4, 1) : Key(Keys.F10)
+        Assert.True(Plugin.WaitFor(Function() C(Of Button)("btnDXFSave").Enabled))
+        Plugin.Ui(Sub() C(Of Label)("lblLoadedDXFPath").Text = Path.Combine(file, "part.dxf")) ' a file is no folder: the save fails
+        Assert.Contains(Plugin.SeenDuring(Sub() Click("btnDXFSave")), Function(s) s.Contains("Exception"))
+        Assert.True(U(Function() C(Of Button)("btnDXFSave").Enabled AndAlso Not M().IsSaved))
     End Sub
 
     <Fact>

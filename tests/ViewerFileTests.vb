@@ -50,11 +50,15 @@ Public Class ViewerFileTests
         File.WriteAllText(f, "x,y,z" & vbLf & "1,5,9" & vbLf & "3,2,7" & vbLf & "-4,-2,-1" & vbLf)
         Dim reader As New XYZReader(f)
         Dim pts = reader.ReadFile()
+        Using File.Open(f, FileMode.Open, FileAccess.ReadWrite, FileShare.None) ' the reader has let the file go
+        End Using
         Assert.Equal(4, pts.Count)
         Assert.Equal(1.0F, pts(3).X)
         Dim lo = reader.GetMinMeshPosition(pts.ToArray()), hi = reader.GetMaxMeshPosition(pts.ToArray())
         Assert.Equal({-4.0F, -2.0F, -1.0F}, {lo.X, lo.Y, lo.Z})
         Assert.Equal({3.0F, 5.0F, 9.0F}, {hi.X, hi.Y, hi.Z})
+        File.WriteAllText(f, "outline" & vbLf & "1,5" & vbLf) ' a header with no comma: warned of and skipped
+        Assert.Single(Plugin.Ui(Function() New XYZReader(f).ReadFile(False)))
     End Sub
 
 End Class

@@ -233,6 +233,8 @@ Public Class ViewerTests
         File.WriteAllText(path, "this is not an stl")
         Raise(GL, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, {path}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.None))
         Assert.Null(frmViewer.modelVAO) ' set by the read, then dropped by the error branch
+        Assert.Empty(frmViewer.modelVAOList)
+        Assert.Equal(1.0, CDbl(F(Of CraftyViewer.Mouse_Orbit.Orbiter)("orb").scaleVal))
         Assert.True(Plugin.Ui(Function() V.Visible))
         Plugin.Ui(Sub() V.ClostItemsClearViewToolStripMenuItem.PerformClick())
     End Sub

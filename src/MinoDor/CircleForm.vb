@@ -71,12 +71,30 @@ Public Class CircleForm
                 btnMoveCntr.Enabled = True
                 btnMoveToCenterZero.Enabled = True
             Catch ex As Exception
+                ' No circle fits these points (they lie on one line): nothing is shown or enabled.
+                lblCenter.Text = "N/A"
+                lblCurRad.Text = "N/A"
+                lblDiameter.Text = "N/A"
+                btnSaveCircle.Enabled = False
+                btnSaveArc.Enabled = False
+                btnMoveCntr.Enabled = False
+                btnMoveToCenterZero.Enabled = False
+                Exit Sub
             End Try
         ElseIf pointlist.Count > 3 Then
             Try
                 Geometry.CircleFit.LeastSquareCircle(pointlist, CenterPt, radius)
                 btnSaveArc.Enabled = False
             Catch ex As Exception
+                ' No circle fits these points (they lie on one line): nothing is shown or enabled.
+                lblCenter.Text = "N/A"
+                lblCurRad.Text = "N/A"
+                lblDiameter.Text = "N/A"
+                btnSaveCircle.Enabled = False
+                btnSaveArc.Enabled = False
+                btnMoveCntr.Enabled = False
+                btnMoveToCenterZero.Enabled = False
+                Exit Sub
             End Try
         End If
         lblCenter.Text = "X: " & fn(CenterPt.X, 4) & " Y: " & fn(CenterPt.Y, 4)

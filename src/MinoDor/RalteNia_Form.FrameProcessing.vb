@@ -982,6 +982,8 @@ Partial Public Class RalteNia_Form
             Using New Centered_MessageBox(Me)
                 RalteNiaMsgBox.Show(Me, Convert.ToString(ex))
             End Using
+            ' A failed save leaves IsSaved and the button as they were.
+            Exit Sub
         End Try
 
         IsSaved = True

@@ -65,6 +65,10 @@ Partial Public Class frmViewer
         ' scale set.
         If stlModel.Get_Process_Error() Then
 
+            ' The failed model leaves the list, and the bounds and scale go back to their reset.
+            modelVAOList.Remove(modelVAO)
+            ResetViewBounds()
+            orb.Reset_Scale()
             modelVAO = Nothing
 
             Draw_GL.Configure(GL_Monitor, Draw_GL.Ortho_Mode.CENTER, colorBG)
@@ -112,6 +116,7 @@ Partial Public Class frmViewer
 
         If perimMesh.Get_Process_Error() Then ' Show an error message if the reader detects an error
 
+            perimeterVAOList.Remove(perimeterVAO)
             perimeterVAO = Nothing
 
             RalteNiaMsgBox.Show("Error on load of Perimeter...")
@@ -165,6 +170,7 @@ Partial Public Class frmViewer
 
         If gridMesh.Get_Process_Error() Then
 
+            gridVAOList.Remove(gridVAO)
             gridVAO = Nothing
 
             Draw_GL.Configure(GL_Monitor, Draw_GL.Ortho_Mode.CENTER, colorBG)
@@ -213,6 +219,7 @@ Partial Public Class frmViewer
 
         If pcloudMesh.Get_Process_Error() Then
 
+            pcloudVAOList.Remove(pcloudVAO)
             pcloudVAO = Nothing
 
             Draw_GL.Configure(GL_Monitor, Draw_GL.Ortho_Mode.CENTER, colorBG)

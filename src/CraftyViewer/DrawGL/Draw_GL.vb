@@ -16,33 +16,33 @@ Namespace CraftyViewer.DrawGL
         ''' </summary>
         Public OrbitPivotMarkerColor As System.Drawing.Color = System.Drawing.Color.Yellow
 
+        Private GridValue As Boolean
         Public Property Grid As Boolean
             Get
-                Dim GridValue As Object
-                Return GridValue = True
+                Return GridValue
             End Get
             Set(ByVal value As Boolean)
-                Dim GridValue As Object = value
+                GridValue = value
             End Set
         End Property
 
+        Private WCSValue As Boolean
         Public Property WCS As Boolean
             Get
-                Dim WCSValue As Object
-                Return WCSValue = True
+                Return WCSValue
             End Get
             Set(ByVal value As Boolean)
-                Dim WCSValue As Object = value
+                WCSValue = value
             End Set
         End Property
 
+        Private ToolValue As Boolean
         Public Property Tool As Boolean
             Get
-                Dim ToolValue As Object
-                Return ToolValue = True
+                Return ToolValue
             End Get
             Set(ByVal value As Boolean)
-                Dim ToolValue As Object = value
+                ToolValue = value
             End Set
         End Property
 

@@ -114,46 +114,47 @@ Public Class HmapReader
         Dim yValues(100000) As Single
         Dim zValues(100000) As Single
 
-        Dim FReader As StreamReader = My.Computer.FileSystem.OpenTextFileReader(filePath)
-        i = 0
-        Dim line As String = FReader.ReadLine()
-        ' Reading stops at the first blank line or at the end of the file.
-        While line <> ""
+        Using FReader As StreamReader = My.Computer.FileSystem.OpenTextFileReader(filePath)
+            i = 0
+            Dim line As String = FReader.ReadLine()
+            ' Reading stops at the first blank line or at the end of the file.
+            While line <> ""
 
-            Parts = line.Split(","c)
-            Dim x As String = Parts(0)
-            ' A line with no comma throws here.
-            Dim y As String = Parts(1)
-            If x = "" Or y = "" Then
-                MessageBox.Show("You didn't enter at least  X and Y in perimeter/grid file, check the '.perim' or '.grid' file for x,y cooridinate errors.")
-            End If
-            ' A line is kept if x or y is numeric. Fields that fail to convert stay 0, and columns
-            ' after the third are ignored.
-            If (IsNumeric(x) Or IsNumeric(y)) Then
-                i = i + 1
-                fileSize = i
+                Parts = line.Split(","c)
+                Dim x As String = Parts(0)
+                ' A line with no comma has no y, so the warning below shows.
+                Dim y As String = If(Parts.Length > 1, Parts(1), "")
+                If x = "" Or y = "" Then
+                    MessageBox.Show("You didn't enter at least  X and Y in perimeter/grid file, check the '.perim' or '.grid' file for x,y cooridinate errors.")
+                End If
+                ' A line is kept if x or y is numeric. Fields that fail to convert stay 0, and columns
+                ' after the third are ignored.
+                If (IsNumeric(x) Or IsNumeric(y)) Then
+                    i = i + 1
+                    fileSize = i
 
-                zValues(i) = 0
+                    zValues(i) = 0
 
-                For j As Integer = 0 To Parts.Length - 1
-                    Try
-                        Select Case j
-                            Case 0
-                                xValues(i) = Convert.ToSingle(Parts(j))
-                            Case 1
-                                yValues(i) = Convert.ToSingle(Parts(j))
-                            Case 2
-                                zValues(i) = Convert.ToSingle(Parts(j))
+                    For j As Integer = 0 To Parts.Length - 1
+                        Try
+                            Select Case j
+                                Case 0
+                                    xValues(i) = Convert.ToSingle(Parts(j))
+                                Case 1
+                                    yValues(i) = Convert.ToSingle(Parts(j))
+                                Case 2
+                                    zValues(i) = Convert.ToSingle(Parts(j))
 
-                        End Select
+                            End Select
 
-                    Catch ex As Exception
-                    End Try
+                        Catch ex As Exception
+                        End Try
 
-                Next
-            End If
-            line = FReader.ReadLine()
-        End While
+                    Next
+                End If
+                line = FReader.ReadLine()
+            End While
+        End Using
 
         'if the last point is not the start point, add the start point again
         If close = True Then

@@ -118,40 +118,41 @@ Public Class XYZAReader
         Dim zValues(1000000) As Single
         Dim aValues(1000000) As Single
 
-        Dim FReader As StreamReader = My.Computer.FileSystem.OpenTextFileReader(filePath)
+        Using FReader As StreamReader = My.Computer.FileSystem.OpenTextFileReader(filePath)
 
-        i = 0
-        Dim line As String = FReader.ReadLine()
-        ' Every non-blank line counts as a point, including header lines. Reading stops at the
-        ' first blank line.
-        While line <> ""
-            i = i + 1
-            fileSize = i
+            i = 0
+            Dim line As String = FReader.ReadLine()
+            ' Every non-blank line counts as a point, including header lines. Reading stops at the
+            ' first blank line.
+            While line <> ""
+                i = i + 1
+                fileSize = i
 
-            Parts = line.Split(","c)
-            Dim x As String = Parts(0)
+                Parts = line.Split(","c)
+                Dim x As String = Parts(0)
 
-            Dim y As String = Parts(1)
-            If x = "" Or y = "" Then
-                MessageBox.Show("You didn't enter at least  X and Y in perimeter/grid file, check the '.perim' or '.grid' file for x,y cooridinate errors.")
-            End If
-            zValues(i) = 0
-            ' There is no Try here, so one non-numeric field throws and ends the whole read.
-            ' Missing z or a fields stay 0, and columns after the fourth are ignored.
-            For j = 0 To Parts.Length - 1
-                If j = 0 Then
-                    xValues(i) = Convert.ToSingle(Parts(j))
-
-                ElseIf j = 1 Then
-                    yValues(i) = Convert.ToSingle(Parts(j))
-                ElseIf j = 2 Then
-                    zValues(i) = Convert.ToSingle(Parts(j))
-                ElseIf j = 3 Then
-                    aValues(i) = Convert.ToSingle(Parts(j))
+                Dim y As String = Parts(1)
+                If x = "" Or y = "" Then
+                    MessageBox.Show("You didn't enter at least  X and Y in perimeter/grid file, check the '.perim' or '.grid' file for x,y cooridinate errors.")
                 End If
-            Next
-            line = FReader.ReadLine()
-        End While
+                zValues(i) = 0
+                ' There is no Try here, so one non-numeric field throws and ends the whole read.
+                ' Missing z or a fields stay 0, and columns after the fourth are ignored.
+                For j = 0 To Parts.Length - 1
+                    If j = 0 Then
+                        xValues(i) = Convert.ToSingle(Parts(j))
+
+                    ElseIf j = 1 Then
+                        yValues(i) = Convert.ToSingle(Parts(j))
+                    ElseIf j = 2 Then
+                        zValues(i) = Convert.ToSingle(Parts(j))
+                    ElseIf j = 3 Then
+                        aValues(i) = Convert.ToSingle(Parts(j))
+                    End If
+                Next
+                line = FReader.ReadLine()
+            End While
+        End Using
 
 
         For i = 1 To fileSize
